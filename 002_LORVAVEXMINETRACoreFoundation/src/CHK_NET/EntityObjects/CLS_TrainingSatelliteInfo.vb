@@ -1,0 +1,13 @@
+Namespace Chk_Net.EntityObjects
+    Public Class CLS_TrainingSatelliteInfo
+        Public Property ProgramCode As String
+        Public Property Description As String
+        ''' <summary>
+        ''' CreationDate is kept as text here, while the serial key record uses DateTime.
+        ''' </summary>
+        Public Property CreationDate As String
+        Public Property TrainingProject As Integer
+        Public Property TrainingProjectVersion As String
+        Public Property UrlTrainingVideo As String
+    End Class
+End Namespace

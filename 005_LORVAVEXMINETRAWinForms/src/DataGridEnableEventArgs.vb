@@ -1,0 +1,16 @@
+Public Class DataGridEnableEventArgs
+    Inherits EventArgs
+
+    Public Overloads Property Column As Integer
+    Public Overloads Property Row As Integer
+    Public Overloads Property EnableValue As Boolean
+
+    ''' <summary>
+    ''' Arguments are row then column, opposite to the property declaration order.
+    ''' </summary>
+    Public Sub New(row As Integer, col As Integer, val As Boolean)
+        Me.Row = row : Me.Column = col : Me.EnableValue = val
+    End Sub
+
+
+End Class
