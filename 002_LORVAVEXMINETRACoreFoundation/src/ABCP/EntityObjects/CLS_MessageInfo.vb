@@ -45,6 +45,7 @@ Namespace ABCP.EntityObjects
 		Public Enum eMessageType
 			Message
 			Flag
+			Schedule
 		End Enum
 
 		''' <summary>

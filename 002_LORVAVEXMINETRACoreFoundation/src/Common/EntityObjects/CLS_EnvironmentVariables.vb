@@ -2,6 +2,7 @@ Imports LORVAVEX.EVRERA.[GLOBAL]
 
 Namespace Common.EntityObjects
     Public Class CLS_EnvironmentVariables
+        Public Const PROGRAM_CODE As String = "ENTORNO"
 
         Enum eVariable
             None = 0
@@ -14,6 +15,8 @@ Namespace Common.EntityObjects
             LoginYSusSubordinados
             MesProcesoSinf
             AnioProcesoSinf
+            GalleryFolder
+            UploadFolder
         End Enum
 
         ''' <summary>

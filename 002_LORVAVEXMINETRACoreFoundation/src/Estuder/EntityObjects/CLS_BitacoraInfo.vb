@@ -44,6 +44,7 @@ Namespace Estuder.EntityObjects
             Chk_Version = 13
             Bitacora = 14
             Form = 15
+            EnvioAlerta = 16
         End Enum
 
         Public Property Id As Int32

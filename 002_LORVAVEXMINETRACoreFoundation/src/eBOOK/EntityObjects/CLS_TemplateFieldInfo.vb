@@ -39,21 +39,21 @@ Public Class CLS_TemplateFieldInfo
         FunctionOutParameters = String.Empty
     End Sub
 
-    Public Property Id As Integer
-    Public Property Description As String
-    Public Property SectionType As Char
-    Public Property IsMandatory As Boolean
-    Public Property HelpId As Integer
-    Public Property HelpName As String
-    Public Property ParentField As String
-    Public Property FilterField As String
-    Public Property BindingTable As Integer
-    Public Property BindingBookName As String
-    Public Property BindingField As String
-    Public Property IsKeyField As Boolean
-    Public Property TemplateId As Integer
+    Public Property Id As Integer Implements Interfaces.iField.Id
+    Public Property Description As String Implements Interfaces.iField.Description
+    Public Property SectionType As Char Implements Interfaces.iField.SectionType
+    Public Property IsMandatory As Boolean Implements Interfaces.iField.IsMandatory
+    Public Property HelpId As Integer Implements Interfaces.iField.HelpId
+    Public Property HelpName As String Implements Interfaces.iField.HelpName
+    Public Property ParentField As String Implements Interfaces.iField.ParentField
+    Public Property FilterField As String Implements Interfaces.iField.FilterField
+    Public Property BindingTable As Integer Implements Interfaces.iField.BindingTable
+    Public Property BindingBookName As String Implements Interfaces.iField.BindingBookName
+    Public Property BindingField As String Implements Interfaces.iField.BindingField
+    Public Property IsKeyField As Boolean Implements Interfaces.iField.IsKeyField
+    Public Property TemplateId As Integer Implements Interfaces.iField.TemplateId
 
-    Public Property FieldType As String
+    Public Property FieldType As String Implements Interfaces.iField.FieldType
         Get
             Return mFieldType.Trim().ToUpper()
         End Get
@@ -64,12 +64,12 @@ Public Class CLS_TemplateFieldInfo
         End Set
     End Property
 
-    Public Property Hide As Boolean
-    Public Property ActualizaChecka As Boolean
-    Public Property IsPassword As Boolean
-    Public Property PasswordTable As Integer
+    Public Property Hide As Boolean Implements Interfaces.iField.Hide
+    Public Property ActualizaChecka As Boolean Implements Interfaces.iField.ActualizaChecka
+    Public Property IsPassword As Boolean Implements Interfaces.iField.IsPassword
+    Public Property PasswordTable As Integer Implements Interfaces.iField.PasswordTable
 
-    Public Property Length As Integer
+    Public Property Length As Integer Implements Interfaces.iField.Length
         Get
             Return mLength
         End Get
@@ -80,33 +80,33 @@ Public Class CLS_TemplateFieldInfo
         End Set
     End Property
 
-    Public Property Validation As String
-    Public Property TabIndex As Integer
-    Public Property BaseField As Integer
-    Public Property WebService As String
-    Public Property Unique As Boolean
-    Public Property Multiple As Boolean
-    Public Property Formula As String
-    Public Property Letter As String
-    Public Property CalculationOrder As Integer
-    Public Property [ReadOnly] As Boolean
-    Public Property Definitive As Boolean
-    Public Property FieldName As String
-    Public Property Documentation As String
-    Public Property SpecialValidation As String
-    Public Property SpecialFunction As String
-    Public Property AutomaticSpecialFunction As Boolean
-    Public Property LinkToBook As Integer
-    Public Property UseColor As Boolean
-    Public Property LinkToBookName As String
-    Public Property View As Integer
-    Public Property DefaultValue As String
-    Public Property HourType As Boolean
-    Public Property PageIndex As Integer
-    Public Property Coord_X As Integer
-    Public Property Coord_Y As Integer
+    Public Property Validation As String Implements Interfaces.iField.Validation
+    Public Property TabIndex As Integer Implements Interfaces.iField.TabIndex
+    Public Property BaseField As Integer Implements Interfaces.iField.BaseField
+    Public Property WebService As String Implements Interfaces.iField.WebService
+    Public Property Unique As Boolean Implements Interfaces.iField.Unique
+    Public Property Multiple As Boolean Implements Interfaces.iField.Multiple
+    Public Property Formula As String Implements Interfaces.iField.Formula
+    Public Property Letter As String Implements Interfaces.iField.Letter
+    Public Property CalculationOrder As Integer Implements Interfaces.iField.CalculationOrder
+    Public Property [ReadOnly] As Boolean Implements Interfaces.iField.[ReadOnly]
+    Public Property Definitive As Boolean Implements Interfaces.iField.Definitive
+    Public Property FieldName As String Implements Interfaces.iField.FieldName
+    Public Property Documentation As String Implements Interfaces.iField.Documentation
+    Public Property SpecialValidation As String Implements Interfaces.iField.SpecialValidation
+    Public Property SpecialFunction As String Implements Interfaces.iField.SpecialFunction
+    Public Property AutomaticSpecialFunction As Boolean Implements Interfaces.iField.AutomaticSpecialFunction
+    Public Property LinkToBook As Integer Implements Interfaces.iField.LinkToBook
+    Public Property UseColor As Boolean Implements Interfaces.iField.UseColor
+    Public Property LinkToBookName As String Implements Interfaces.iField.LinkToBookName
+    Public Property View As Integer Implements Interfaces.iField.View
+    Public Property DefaultValue As String Implements Interfaces.iField.DefaultValue
+    Public Property HourType As Boolean Implements Interfaces.iField.HourType
+    Public Property PageIndex As Integer Implements Interfaces.iField.PageIndex
+    Public Property Coord_X As Integer Implements Interfaces.iField.Coord_X
+    Public Property Coord_Y As Integer Implements Interfaces.iField.Coord_Y
 
-    Public Property Width As Integer
+    Public Property Width As Integer Implements Interfaces.iField.Width
         Get
             Return mWidth
         End Get
@@ -117,11 +117,11 @@ Public Class CLS_TemplateFieldInfo
         End Set
     End Property
 
-    Public Property IsTotalizable As Boolean
-    Public Property MultiLine As Boolean
-    Public Property IsEmail As Boolean
-    Public Property EnvironmentVariable As LORVAVEX.MINETRA.CoreFoundation.Common.EntityObjects.CLS_EnvironmentVariables.eVariable
-    Public Property DisplayFormat As String
+    Public Property IsTotalizable As Boolean Implements Interfaces.iField.IsTotalizable
+    Public Property MultiLine As Boolean Implements Interfaces.iField.MultiLine
+    Public Property IsEmail As Boolean Implements Interfaces.iField.IsEmail
+    Public Property EnvironmentVariable As LORVAVEX.MINETRA.CoreFoundation.Common.EntityObjects.CLS_EnvironmentVariables.eVariable Implements Interfaces.iField.EnvironmentVariable
+    Public Property DisplayFormat As String Implements Interfaces.iField.DisplayFormat
     Public Property FunctionInParameters As String
     Public Property FunctionOutParameters As String
 

@@ -70,11 +70,11 @@ Public Class CLS_ScheduleAppointmentInfo
 	Public Property ActivityTypeName As String = String.Empty
 	Public Property Comment As String = String.Empty
 	''' <summary>
-	''' Each new instance reads GLOBAL.gUsuario.Login when it is constructed, so that login must be
+	''' Each new instance reads [GLOBAL].gUsuario.Login when it is constructed, so that login must be
 	''' available before any appointment is created.
 	''' </summary>
-	Public Property AssignedUser As String = GLOBAL.gUsuario.Login
-	Public Property Supervisor As String = GLOBAL.gUsuario.Login
+	Public Property AssignedUser As String = [GLOBAL].gUsuario.Login
+	Public Property Supervisor As String = [GLOBAL].gUsuario.Login
 	Public Property Help1 As String = String.Empty
 	Public Property HelpId1 As Integer
 	Public Property Help2 As String = String.Empty
