@@ -27,3 +27,5 @@ CREATE TABLE PRINT_ITEMS (ITEM NVARCHAR(5), NAME_PAGE NVARCHAR(50));
 -- 004 eBook: books, templates, field notes, virtual files
 
 -- 004 Common: project variables
+CREATE TABLE PROJECT_VARIABLES (Num_doc INT IDENTITY(1,1) PRIMARY KEY, ProgramName NVARCHAR(50), SectionName NVARCHAR(50), VariableName NVARCHAR(100),
+    VariableType NVARCHAR(20), ValueType NVARCHAR(20), ClaveValue NVARCHAR(50), TextoValue NVARCHAR(MAX), NumeroValue FLOAT, FechaValue DATETIME, FileValue NVARCHAR(MAX));
