@@ -19,6 +19,10 @@ CREATE TABLE PRINT_ITEMS (ITEM NVARCHAR(5), NAME_PAGE NVARCHAR(50));
 -- 004 ABCP: messages, permission catalogue, login retries
 
 -- 004 Estuder: audit log and client configuration
+CREATE TABLE BITACORA (Id INT IDENTITY(1,1) PRIMARY KEY, UserBita INT, FhaBita DATETIME, TipoBita INT, DescBita NVARCHAR(MAX), NetBita NVARCHAR(100),
+    ModuBita NVARCHAR(100), FormBita NVARCHAR(100), UsriniBita NVARCHAR(10), ElmtBita INT, Version NVARCHAR(50), UsrNameBita NVARCHAR(50));
+CREATE TABLE BITACORA_ESTADISTICAS (Id INT IDENTITY(1,1) PRIMARY KEY, Login NVARCHAR(50), Fecha DATETIME, Tipo INT, Mensaje NVARCHAR(MAX), Forma NVARCHAR(100),
+    Elemento INT, ProjectId INT);
 
 -- 004 Estuder: menu options, menu permissions, module variables, option types, ribbon
 
