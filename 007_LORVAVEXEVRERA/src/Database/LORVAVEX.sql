@@ -23,6 +23,11 @@ CREATE TABLE BITACORA (Id INT IDENTITY(1,1) PRIMARY KEY, UserBita INT, FhaBita D
     ModuBita NVARCHAR(100), FormBita NVARCHAR(100), UsriniBita NVARCHAR(10), ElmtBita INT, Version NVARCHAR(50), UsrNameBita NVARCHAR(50));
 CREATE TABLE BITACORA_ESTADISTICAS (Id INT IDENTITY(1,1) PRIMARY KEY, Login NVARCHAR(50), Fecha DATETIME, Tipo INT, Mensaje NVARCHAR(MAX), Forma NVARCHAR(100),
     Elemento INT, ProjectId INT);
+CREATE TABLE CONFIG99 (Id INT IDENTITY(1,1) PRIMARY KEY, Nombre NVARCHAR(200), Direccion NVARCHAR(500), Empresa NVARCHAR(200), NombreImg NVARCHAR(500),
+    Imagen VARBINARY(MAX), SmtpServer NVARCHAR(200), SmtpPort INT, SmtpLogin NVARCHAR(200), SmtpPass NVARCHAR(200), SmtpSSL BIT, AdminEmail NVARCHAR(200),
+    RespAvisos BIT, RespDias INT, RespDirect NVARCHAR(500), BackupFrecuency INT, LogoFileName NVARCHAR(500), LogoFileData VARBINARY(MAX), IsProxy BIT,
+    ProxyServer NVARCHAR(200), ProxyPort INT, ProxyDomain NVARCHAR(200), ProxyLogin NVARCHAR(200), ProxyPass NVARCHAR(200), IsTraining BIT,
+    LastProductionProjectId INT, OptionTypeId INT, UserName NVARCHAR(50), CultureFormat NVARCHAR(20), BitacoraDays INT, BitacoraStorage INT);
 
 -- 004 Estuder: menu options, menu permissions, module variables, option types, ribbon
 
