@@ -73,12 +73,14 @@ Public Class MessageTests
             Dim flagWithoutText = NewMessage(CLS_MessageInfo.eMessageType.Flag, 2) : flagWithoutText.Message = ""
             Dim scheduleBefore1950 = NewMessage(CLS_MessageInfo.eMessageType.Schedule, 2)
             scheduleBefore1950.InitialDate = #12/31/1949# : scheduleBefore1950.FinalDate = #1/2/2026#
+            Dim scheduleWithoutEnd = NewMessage(CLS_MessageInfo.eMessageType.Schedule, 2) : scheduleWithoutEnd.InitialDate = #1/2/2026#
             Return New TheoryData(Of String, CLS_MessageInfo) From {
                 {"El Destinatario del mensaje/bandera no es válido", noDestination},
                 {"El campo Asunto es obligatorio!", noSubject},
                 {"El campo Mensaje es obligatorio!", noBody},
                 {"El campo Mensaje es obligatorio!", flagWithoutText},
-                {"""Fecha de Che"" parece no tener un valor válido", scheduleBefore1950}}
+                {"""Fecha de Che"" parece no tener un valor válido", scheduleBefore1950},
+                {"""Fecha de Finalización"" parece no tener un valor válido", scheduleWithoutEnd}}
         End Get
     End Property
 
