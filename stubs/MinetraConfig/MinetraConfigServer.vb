@@ -1,19 +1,25 @@
-' Stand-in for the MinetraConfig WCF service, which can't be had here: it implements 004's MinetraConfig.IService
-' with BasicHttpBinding at the address it is started on (127.0.0.1). GetEmail takes a licence, and this stand-in
-' checks none: it refuses every call with a fault.
+' Stand-in for the MinetraConfig WCF service (004's MinetraConfig.IService), which can't be had here. It listens with
+' BasicHttpBinding at the address it is started on (127.0.0.1). GetEmail takes a licence, and this stand-in checks
+' none: it answers every request with a fault that refuses it. It answers at the message level (Action "*") because
+' Mono's WCF client sends GetEmailAsync as an operation of its own rather than as GetEmail.
 Imports System.ServiceModel
-Imports System.Threading.Tasks
-Imports LORVAVEX.MINETRA.CoreFoundation.MinetraConfig
+Imports System.ServiceModel.Channels
+
+<ServiceContract(Name:="IService")>
+Public Interface IRefusingService
+    <OperationContract(Action:="*", ReplyAction:="*")>
+    Function Refuse(ByVal request As Message) As Message
+End Interface
 
 <ServiceBehavior(InstanceContextMode:=InstanceContextMode.Single)>
 Public Class MinetraConfigServer
-    Implements IService
+    Implements IRefusingService
 
     Private host As ServiceHost
 
     Public Sub Start(ByVal address As Uri)
         host = New ServiceHost(Me, address)
-        host.AddServiceEndpoint(GetType(IService), New BasicHttpBinding(), "")
+        host.AddServiceEndpoint(GetType(IRefusingService), New BasicHttpBinding(), "")
         host.Open()
     End Sub
 
@@ -21,11 +27,8 @@ Public Class MinetraConfigServer
         host.Close()
     End Sub
 
-    Public Function GetEmail(ByVal code As String, ByVal license As String) As CLS_Email_Info Implements IService.GetEmail
-        Throw New FaultException("License refused")
-    End Function
-
-    Public Function GetEmailAsync(ByVal code As String, ByVal license As String) As Task(Of CLS_Email_Info) Implements IService.GetEmailAsync
-        Throw New FaultException("License refused")
+    Public Function Refuse(ByVal request As Message) As Message Implements IRefusingService.Refuse
+        Dim fault As MessageFault = MessageFault.CreateFault(New FaultCode("LicenseRefused"), "License refused")
+        Return Message.CreateMessage(request.Version, fault, request.Headers.Action)
     End Function
 End Class
