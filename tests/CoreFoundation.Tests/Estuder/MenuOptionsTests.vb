@@ -60,6 +60,6 @@ Public Class MenuOptionsTests
         Assert.False(Menu.GetOptionTable().Columns.Contains("FileData"))
         Dim Table = Menu.GetOptionTable(True)
         Assert.Equal(New Byte() {1, 2, 3}, CType(Table.Rows(0)("FileData"), Byte()))
-        Assert.Equal("Ventas", Table.Rows(0)(CLS_MenuOptionInfo.FieldName.ShortDescription))
+        Assert.Equal("Ventas", CStr(Table.Rows(0)(CLS_MenuOptionInfo.FieldName.ShortDescription)))
     End Sub
 End Class

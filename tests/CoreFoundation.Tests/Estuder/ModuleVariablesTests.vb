@@ -47,6 +47,6 @@ Public Class ModuleVariablesTests
         Assert.Equal(2, Variables.GetSimpleHelpTable().Rows.Count)
         Dim Table = Variables.GetSimpleHelpTable("Vista")
         Assert.Equal(1, Table.Rows.Count)
-        Assert.Equal("Cantidad", Table.Rows(0)(CLS_ModuleVariablesInfo.FieldName.VariableName))
+        Assert.Equal("Cantidad", CStr(Table.Rows(0)(CLS_ModuleVariablesInfo.FieldName.VariableName)))
     End Sub
 End Class

@@ -44,8 +44,8 @@ Public Class RibbonTests
         Assert.False(Ribbon.CreateRibbonPageOptions("Otra", New List(Of String), "EST"))
 
         Dim Page = CType(Ribbon.GetPageConfiguration("Reportes", "EST"), DataTable)
-        Assert.Equal({"Ventas=0", "Compras=1"}, Page.Rows.Cast(Of DataRow)().Select(Function(r) r("ItemName") & "=" & CInt(r("ItemOrder"))))
-        Assert.Equal("Reportes", Page.Rows(0)("GroupName"))
+        Assert.Equal({"Ventas=0", "Compras=1"}, Page.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("ItemName")) & "=" & CInt(r("ItemOrder"))))
+        Assert.Equal("Reportes", CStr(Page.Rows(0)("GroupName")))
         Assert.True(Ribbon.PageAlreadyExists("Reportes"))
         Assert.Equal(0, CType(Ribbon.GetPageConfiguration("Reportes", "OTRO"), DataTable).Rows.Count)
     End Sub
