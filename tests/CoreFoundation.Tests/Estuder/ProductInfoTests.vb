@@ -1,0 +1,23 @@
+Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer
+Imports Xunit
+
+Public Class ProductInfoTests
+    <Fact>
+    Public Sub ProductRecord_SaveInsertsThenUpdates_SaveWithoutArgumentsSetsTheVersion()
+        StandInDatabase.NewDatabase()
+        Dim product As New CLS_ProductInfo
+        Assert.Equal(0L, product.GetEntityObject().Id)
+
+        Dim id As Integer = product.Save(New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_ProductInfo With {.EstuderVersion = "5.2.2.5"})
+        Dim stored = product.GetEntityObject()
+        Assert.Equal(Tuple.Create(CLng(id), "5.2.2.5"), Tuple.Create(stored.Id, stored.EstuderVersion))
+
+        stored.EstuderVersion = "5.3.0.0"
+        Assert.Equal(1, product.Save(stored))
+        Assert.Equal("5.3.0.0", product.GetEntityObject().EstuderVersion)
+
+        Assert.Equal(id, product.Save())
+        Assert.Equal("Estuder.exe", product.GetEntityObject().EstuderVersion)
+        Assert.Throws(Of Exception)(Function() product.Save(Nothing))
+    End Sub
+End Class
