@@ -1,6 +1,7 @@
 Imports System.Configuration
 Imports LORVAVEX.EVRERA
 Imports LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer
+Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer
 Imports Xunit
 
 Public Class LicenseServiceProxyTests
@@ -30,8 +31,8 @@ Public Class LicenseServiceProxyTests
         Try
             StandInDatabase.NewDatabase()
             [GLOBAL].CONFIG.ProjectCode = "7"
-            Dim product As New Estuder.BusinessLayer.CLS_ProductInfo
-            Dim id As Integer = product.Save(New Estuder.EntityObjects.CLS_ProductInfo With {.EstuderVersion = "5.2.2.5"})
+            Dim product As New CLS_ProductInfo
+            Dim id As Integer = product.Save(New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_ProductInfo With {.EstuderVersion = "5.2.2.5"})
             Assert.Equal(Tuple.Create(CLng(id), "5.2.2.5"), Tuple.Create(product.GetEntityObject().Id, product.GetEntityObject().EstuderVersion))
             Assert.Equal({"http://tempuri.org/LicenseServiceActive", "http://tempuri.org/UpdateProjectVersion"}, server.Calls)
 
