@@ -23,7 +23,7 @@ Public Class ProjectTests
         Assert.Equal(Tuple.Create(id, "P1", "Proyecto uno", New Date(2024, 3, 1), b.InitialCatalog),
                      Tuple.Create(project.Id, project.ProjectCode, project.ProjectName, project.CreationDate, project.EbookDatabase))
         Dim conexion As Object = New CLS_Project().GetConnectionStringsObject(project)
-        Assert.Equal("en eBook", SqlHelper.ExecuteScalar("SELECT EstuderVersion FROM PRODUCT_INFO", CStr(conexion.ConnectionString)))
+        Assert.Equal("en eBook", CStr(SqlHelper.ExecuteScalar("SELECT EstuderVersion FROM PRODUCT_INFO", CStr(conexion.ConnectionString))))
 
         ' With the corporate connection given, the session's system database is not read.
         [GLOBAL].CONFIG.SystemConnectionString = ebook
