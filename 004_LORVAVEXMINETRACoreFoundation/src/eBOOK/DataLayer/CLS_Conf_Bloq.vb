@@ -19,11 +19,17 @@ Namespace eBOOK.DataLayer
         Private Shared ReadOnly BookProperties As PropertyInfo() =
             GetType(CLS_BookInfo).GetProperties().Where(Function(p) p.CanRead AndAlso p.CanWrite).ToArray()
 
+        ''' <summary>
+        ''' The book with this Id; Nothing when there is none.
+        ''' </summary>
         Public Function GetBook(BookId As Integer) As CLS_BookInfo
             Return ReadBooks(SqlHelper.ExecuteDatatable("SELECT * FROM CONF_BLOQ WHERE Id = @Id", ConnectionString,
                                                         New SqlParameter("@Id", BookId))).FirstOrDefault()
         End Function
 
+        ''' <summary>
+        ''' The active book with this name; Nothing when there is none.
+        ''' </summary>
         Public Function GetBook(BookName As String) As CLS_BookInfo
             Return ReadBooks(SqlHelper.ExecuteDatatable("SELECT * FROM CONF_BLOQ WHERE Name = @Name AND Status = @Status", ConnectionString,
                                                         New SqlParameter("@Name", BookName), New SqlParameter("@Status", CInt(CLS_BookInfo.eStatus.Active)))).FirstOrDefault()
