@@ -213,8 +213,8 @@ Namespace Classes
                     SqlText(GroupCode),
                     Environment.NewLine)
                 sql.AppendFormat(
-                    "DELETE FROM STGSEGM.MENU_OPCIONES_PER_USR" & Environment.NewLine &
-                    " USE STGSEGM.MENU_OPCIONES_PERM_USR dl" & Environment.NewLine &
+                    "DELETE FROM STGSEGM.MENU_OPCIONES_PERM_USR" & Environment.NewLine &
+                    " FROM STGSEGM.MENU_OPCIONES_PERM_USR dl" & Environment.NewLine &
                     " WHERE CON_CODE = '{0}'" & Environment.NewLine &
                     " AND CVE_SIST={1}" & Environment.NewLine &
                     " AND NOT EXISTS(" & Environment.NewLine &
@@ -468,7 +468,7 @@ Namespace Classes
                          "LEFT JOIN STGSEGM.MENU_OPCIONES_PERM_USR AS TareasPermT ON TareasPermT.CVE_MENU_OPC = MENU.CVE_MENU_OPC AND TareasPermT.NB_USR_LOGIN='{0}'{1}", SqlText(UserLogin), Environment.NewLine)
         sql.AppendLine("WHERE MENU.NB_MENU_OPC_KEY = 'menu_tareasN' AND MENU.TIPO_MENU_OPC = 1" & Environment.NewLine &
                        "AND MENU.CVE_SIST NOT IN (SELECT SistModT.CVE_SIST FROM tSysModT as SistModT)" & Environment.NewLine &
-                       "UNION SELECT 0")
+                       "UNION SELECT 0,0,0")
         sql.AppendFormat("SELECT 1 FROM STGSEGM.SISTEMA WHERE NB_SIST='{0}'{1}", SqlText(SystemCode), Environment.NewLine)
         sql.AppendLine("")
         sql.AppendLine("")
@@ -545,7 +545,7 @@ Namespace Classes
             sql.AppendLine(")")
             sql.AppendLine("SELECT CAST(sist.ID_SIST AS INT) AS ID_SIST" & Environment.NewLine &
                            "  ,CAST(mop.CVE_MENU_OPC AS BIGINT) AS ID_PERM" & Environment.NewLine &
-                           "  ,CASE WHEN dl.CVE_MENU_OPC IS NULL OR ui.ID_INF IS NULL OR sist.ID_SIST IN (SELECT SistModT.CVE_SIST FROM tSysModT as SistModT) THEN 0" & Environment.NewLine &
+                           "  ,CASE WHEN dl.CVE_MENU_OPC IS NULL OR ui.CVE_SIST IS NOT NULL OR sist.ID_SIST IN (SELECT SistModT.CVE_SIST FROM tSysModT as SistModT) THEN 0" & Environment.NewLine &
                            "  ELSE mp.PERMISO END AS VALOR")
             sql.AppendLine("  FROM STGSEGM.MENU_OPCIONES mop" & Environment.NewLine &
                            "  LEFT JOIN (SELECT ID_SIST, CVE_SIST FROM STGSEGM.SISTEMA) sist ON 1=1")
@@ -631,7 +631,7 @@ Namespace Classes
             sql.AppendLine("WITH tSysModT AS(")
             sql.AppendLine("  SELECT CVE_SIST FROM STGSEGM.SISTEMA WHERE NB_SIST = 'TAREAS'")
             sql.AppendLine(")")
-            sql.AppendLine("SELECT CAST(TOP(1) sist.ID_SIST AS INT) AS ID_SIST")
+            sql.AppendLine("SELECT TOP(1) CAST(sist.ID_SIST AS INT) AS ID_SIST")
             sql.AppendLine("  FROM STGSEGM.MENU_OPCIONES mop")
             sql.AppendLine("  LEFT JOIN (SELECT ID_SIST, CVE_SIST FROM STGSEGM.SISTEMA) sist ON 1=1")
             sql.AppendLine("  JOIN STGSEGM.MENU_OPCIONES_PERM_USR mopu ON mop.CVE_MENU_OPC = mopu.CVE_MENU_OPC AND sist.CVE_SIST = mopu.CVE_SIST")
