@@ -20,6 +20,7 @@
 '     a string variable or a string function / CAST to a char type
 '   SCOPE_IDENTITY() / @@IDENTITY -> last_insert_rowid() (typed numeric(38,0)); IDENT_CURRENT('t')
 '   DELETE t WHERE -> DELETE FROM t WHERE; TRUNCATE TABLE t -> DELETE FROM t
+'   DELETE [FROM] t FROM table [AS] alias WHERE (one table) -> DELETE FROM table AS alias WHERE
 '   CAST/CONVERT(x AS (N)VARCHAR(n)) -> CAST(x AS TEXT); AS BIT -> 0/1; AS INT/BIGINT -> INTEGER;
 '     AS DECIMAL/FLOAT -> REAL; AS DATETIME/DATE -> date text. A select item that is such a CAST, a
 '     variable, GETDATE() or SCOPE_IDENTITY() gets that SQL type in the result.

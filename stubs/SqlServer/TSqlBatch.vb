@@ -715,7 +715,19 @@ Friend Class TSqlBatch
                             If Nm(k + 1) = "PRIMARY" AndAlso U(k + 2) <> "KEY" Then k += 1 : rep = ""
                         Case "INCLUDE" : If call_ Then k = Match(k + 1) : rep = ""
                         Case "TRUNCATE" : If U(k + 1) = "TABLE" Then rep = "DELETE FROM" : k += 1
-                        Case "DELETE" : If U(k + 1) <> "FROM" AndAlso Not Is_(k - 1, ".") Then rep = "DELETE FROM"
+                        Case "DELETE"
+                            If U(k + 1) <> "FROM" AndAlso Not Is_(k - 1, ".") Then rep = "DELETE FROM"
+                            ' DELETE [FROM] t FROM table [AS] alias WHERE (one table) -> DELETE FROM table AS alias WHERE
+                            Dim j = If(U(k + 1) = "FROM", k + 2, k + 1)
+                            While j < b AndAlso (Nm(j) <> "" OrElse Is_(j, ".")) AndAlso U(j) <> "FROM" AndAlso U(j) <> "WHERE"
+                                j += 1
+                            End While
+                            If U(j) = "FROM" AndAlso Not Is_(k - 1, ".") Then
+                                Dim e = j + 2
+                                While Is_(e, ".") : e += 2 : End While
+                                Dim alias_ = U(e) <> "AS" AndAlso U(e) <> "WHERE" AndAlso Nm(e) <> ""
+                                rep = "DELETE FROM " & Sub_(j + 1, e) & If(alias_, " AS", "") : k = e - 1
+                            End If
                         Case "OUTPUT"
                             Dim j = k + 1
                             While j < b AndAlso Not {"VALUES", "SELECT", "FROM", "WHERE", "DEFAULT"}.Contains(U(j))
