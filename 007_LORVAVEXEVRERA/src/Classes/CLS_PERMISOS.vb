@@ -220,7 +220,7 @@ Namespace Classes
                     " AND NOT EXISTS(" & Environment.NewLine &
                     " SELECT ID_USR" & Environment.NewLine &
                     " FROM STGSEGM.USUARIO_SISTEMA US" & Environment.NewLine &
-                    " INNER JOIN SISTEMA SIST ON SIST.ID_SIST = US.ID_SIST" & Environment.NewLine &
+                    " INNER JOIN STGSEGM.SISTEMA SIST ON SIST.ID_SIST = US.ID_SIST" & Environment.NewLine &
                     " WHERE US.ID_USR = dl.ID_USR" & Environment.NewLine &
                     " AND SIST.CVE_SIST = {1});",
                     SqlText(GroupCode),
