@@ -66,7 +66,7 @@ Public Class GuardataServer
 
     ' A contact without an id is added under the next id; one with a known id replaces the stored one.
     Public Function SaveContact(ByVal ContactInfo As ContactInfo) As Integer Implements IService.SaveContact
-        If ContactInfo.Id = 0 Then ContactInfo.Id = contacts.Count + 1
+        If ContactInfo.Id = 0 Then ContactInfo.Id = If(contacts.Count = 0, 1, contacts.Max(Function(c) c.Id) + 1)
         contacts.RemoveAll(Function(c) c.Id = ContactInfo.Id)
         contacts.Add(ContactInfo)
         Return ContactInfo.Id

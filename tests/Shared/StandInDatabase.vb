@@ -27,6 +27,10 @@ Public Module StandInDatabase
             Directory.CreateDirectory(folder)
             server = New SqlServerStandIn.TdsServer(0, folder)
             server.Start()
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
+                                                                server.Stop()
+                                                                Directory.Delete(folder, True)
+                                                            End Sub
         End If
         Dim cs As String = server.ConnectionString("db" & Guid.NewGuid().ToString("N"))
         SqlHelper.ExecuteNonQuery(File.ReadAllText(Path.Combine(RepositoryRoot, "007_LORVAVEXEVRERA", "src", "Database", "LORVAVEX.sql")), cs)

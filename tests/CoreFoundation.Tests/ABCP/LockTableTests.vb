@@ -18,5 +18,8 @@ Public Class LockTableTests
         Assert.True(CLS_LockTable.ResetLoginRetries("00-11-22-33-44-55", "PC-1"))
         Assert.Equal(0, CLS_LockTable.GetLoginRetries("00-11-22-33-44-55"))
         Assert.Equal(1, CLS_LockTable.GetLoginRetries("AA-BB-CC-DD-EE-FF"))
+
+        LORVAVEX.EVRERA.DataAccess.SqlHelper.ExecuteNonQuery("DROP TABLE INTENTOS_LOGIN", LORVAVEX.EVRERA.[GLOBAL].CONFIG.PassConnectionString)
+        Assert.False(CLS_LockTable.ExitsTable())
     End Sub
 End Class

@@ -16,6 +16,9 @@ Public Class MessageTests
         message.NeedReadConfirmation = True
         Dim messageId As Integer = messages.Save(message)
         Dim flagId As Integer = messages.Save(NewMessage(CLS_MessageInfo.eMessageType.Flag, 2))
+        Dim readFlag As CLS_MessageInfo = NewMessage(CLS_MessageInfo.eMessageType.Flag, 2)
+        readFlag.Status = CLS_MessageInfo.eStatus.Read : readFlag.ScheduleCode = "SC-Read"
+        Dim readFlagId As Integer = messages.Save(readFlag)
 
         Assert.True(messageId > 0 AndAlso flagId > messageId)
         Dim stored As CLS_MessageInfo = messages.GetMessage(messageId)
@@ -23,8 +26,8 @@ Public Class MessageTests
         Assert.Equal("Junta", stored.Asunto)
         Assert.Equal(flagId, messages.FindBy(New CLS_MessageInfo With {.ScheduleCode = "SC-Flag"}).Single().Id)
         Assert.Equal(messageId, CInt(messages.GetAllMessageByUser(2).Rows.Cast(Of DataRow)().Single()("ID")))
-        Assert.Equal(flagId, CInt(messages.GetAllFlagsByUser(2).Rows.Cast(Of DataRow)().Single()("ID")))
-        Assert.Equal(flagId, messages.GetFlagsByUser(2).Single().Id)
+        Assert.Equal({flagId, readFlagId}, messages.GetAllFlagsByUser(2).Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("ID"))).OrderBy(Function(i) i).ToArray())
+        Assert.Equal({flagId, readFlagId}, messages.GetFlagsByUser(2).Select(Function(m) m.Id).OrderBy(Function(i) i).ToArray())
         Assert.Equal(flagId, messages.GetNewFlags(2).Single().Id)
         Assert.Equal(1, messages.GetNewMessageCount(2))
         Assert.Equal(1, messages.GetNewFlagsCount(2))

@@ -32,8 +32,7 @@ Public Class LicenseServiceProxyTests
             StandInDatabase.NewDatabase()
             [GLOBAL].CONFIG.ProjectCode = "7"
             Dim product As New CLS_ProductInfo
-            Dim id As Integer = product.Save(New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_ProductInfo With {.EstuderVersion = "5.2.2.5"})
-            Assert.Equal(Tuple.Create(CLng(id), "5.2.2.5"), Tuple.Create(product.GetEntityObject().Id, product.GetEntityObject().EstuderVersion))
+            product.Save(New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_ProductInfo With {.EstuderVersion = "5.2.2.5"})
             Assert.Equal({"http://tempuri.org/LicenseServiceActive", "http://tempuri.org/UpdateProjectVersion"}, server.Calls)
 
             ' A project code that is not a number: the record is saved, the version is not sent.

@@ -17,8 +17,8 @@ Public Class CommonTests
 
         SqlHelper.ExecuteNonQuery("INSERT INTO PROJECT_VARIABLES (ProgramName, SectionName, VariableName, NumeroValue) VALUES (@P, @P, 'GetGalleryFolder', 3), (@P, @P, 'GetFotosPath', 7)",
                                   cs, New SqlParameter("@P", CLS_EnvironmentVariables.PROGRAM_CODE))
-        Assert.Equal(3.0, bal.GetEnvironmentVariableValue(CLS_EnvironmentVariables.eVariable.GalleryFolder))
-        Assert.Equal(7.0, bal.GetEnvironmentVariableValue(CLS_EnvironmentVariables.eVariable.UploadFolder))
+        Assert.Equal(Of Object)(3.0, bal.GetEnvironmentVariableValue(CLS_EnvironmentVariables.eVariable.GalleryFolder))
+        Assert.Equal(Of Object)(7.0, bal.GetEnvironmentVariableValue(CLS_EnvironmentVariables.eVariable.UploadFolder))
 
         [GLOBAL].gUsuario = New CLS_USUARIO With {.Login = "ana"}
         Assert.Equal("ana", bal.GetEnvironmentVariableValue(CLS_EnvironmentVariables.eVariable.Usuario))

@@ -38,6 +38,7 @@ Public Class ClientConfigurationTests
         Dim info As New CLS_EstuderConfigurationInfo With {.ClientName = "Cliente", .SmtpPort = 25, .SmtpSSL = True, .BackupFrecuency = CLS_EstuderConfigurationInfo.backupsFrecuency.PorDia}
         Dim id As Integer = config.Save(info)
         Assert.True(id > 0)
+        info.Id = id
         info.ClientAddress = "Calle 1"
         Assert.Equal(1, config.Save(info))
         config.Save(New CLS_EstuderConfigurationInfo With {.ClientName = "De Ana", .UserName = "ana"})
@@ -73,6 +74,10 @@ Public Class ClientConfigurationTests
         Dim published As String = config.GetPublishedImageName(config.GetConfig())
         Assert.Equal(Path.Combine(folder, "logo fondo.jpg"), published)
         Assert.Equal(New Byte() {4, 5, 6}, File.ReadAllBytes(published))
+        ' A file of that name already in the current folder is taken as it is.
+        File.WriteAllBytes(published, New Byte() {7})
+        Assert.Equal(published, config.GetPublishedImageName(config.GetConfig()))
+        Assert.Equal(New Byte() {7}, File.ReadAllBytes(published))
     End Sub
 
     <Fact>

@@ -4,7 +4,7 @@ Imports LORVAVEX.MINETRA.CoreFoundation.Chk_Net.EntityObjects
 
 Namespace Chk_Net.BusinessLayer
     ''' <summary>
-    ''' SOAP client of the licence web service (its types are in MinetraLicenseService), over a basic HTTP binding. The
+    ''' SOAP client of the licence web service, over a basic HTTP binding. The
     ''' service URL is the appSettings key "MinetraLicenseServiceUrl" of the program's configuration file.
     ''' </summary>
     Public Class CLS_LicenseServiceProxy

@@ -50,8 +50,7 @@ Namespace Estuder.BusinessLayer
                 " VALUES (@Nombre, @Direccion, @Empresa, @NombreImg, @Imagen, @SmtpServer, @SmtpPort, @SmtpLogin, @SmtpPass, @SmtpSSL, @AdminEmail," &
                 " @RespAvisos, @RespDias, @RespDirect, @BackupFrecuency, @LogoFileName, @LogoFileData, @IsProxy, @ProxyServer, @ProxyPort, @ProxyDomain, @ProxyLogin, @ProxyPass," &
                 " @IsTraining, @LastProductionProjectId, @OptionTypeId, @UserName, @CultureFormat, @BitacoraDays, @BitacoraStorage); SELECT SCOPE_IDENTITY();"
-            Info.Id = CInt(SqlHelper.ExecuteScalar(sql, ConnectionString, Parameters(Info)))
-            Return Info.Id
+            Return CInt(SqlHelper.ExecuteScalar(sql, ConnectionString, Parameters(Info)))
         End Function
 
         ''' <summary>

@@ -11,21 +11,22 @@ Namespace eBOOK.DataLayer
         Public Property ConnectionString As String
 
         ''' <summary>
-        ''' Attachments matching the filter's set Id, FileName, ProgramSec and IdSec, without their file data, in Id order.
+        ''' Attachments matching the filter's set ProgramSec and IdSec, without their file data, in Id order.
         ''' </summary>
         Public Function SimpleHelpFindBy(Filter As CLS_FileAttachInfo) As List(Of CLS_FileAttachInfo)
             Dim conditions As New List(Of String)
             Dim parameters As New List(Of SqlParameter)
-            If Filter.Id <> 0 Then conditions.Add("Id = @Id") : parameters.Add(New SqlParameter("@Id", Filter.Id))
-            If Not String.IsNullOrEmpty(Filter.FileName) Then conditions.Add("FileName = @FileName") : parameters.Add(New SqlParameter("@FileName", Filter.FileName))
             If Not String.IsNullOrEmpty(Filter.ProgramSec) Then conditions.Add("ProgramSec = @ProgramSec") : parameters.Add(New SqlParameter("@ProgramSec", Filter.ProgramSec))
             If Filter.IdSec <> 0 Then conditions.Add("IdSec = @IdSec") : parameters.Add(New SqlParameter("@IdSec", Filter.IdSec))
             Dim sql As String = "SELECT Id, FileName, FileSize, AttachDate, ContentType, ProgramSec, IdSec FROM FILE_ATTACH"
             If conditions.Count > 0 Then sql &= " WHERE " & String.Join(" AND ", conditions)
             Dim result As New List(Of CLS_FileAttachInfo)
             For Each row As DataRow In SqlHelper.ExecuteDatatable(sql & " ORDER BY Id", ConnectionString, parameters.ToArray()).Rows
-                result.Add(New CLS_FileAttachInfo With {.Id = CInt(row("Id")), .FileName = CStr(row("FileName")), .FileSize = CInt(row("FileSize")),
-                           .AttachDate = CDate(row("AttachDate")), .ContentType = CStr(row("ContentType")), .ProgramSec = CStr(row("ProgramSec")), .IdSec = CInt(row("IdSec"))})
+                Dim info As New CLS_FileAttachInfo With {.Id = CInt(row("Id")), .FileName = row("FileName").ToString(), .ContentType = row("ContentType").ToString(),
+                                                         .ProgramSec = row("ProgramSec").ToString(), .IdSec = CInt(row("IdSec"))}
+                If Not IsDBNull(row("FileSize")) Then info.FileSize = CInt(row("FileSize"))
+                If Not IsDBNull(row("AttachDate")) Then info.AttachDate = CDate(row("AttachDate"))
+                result.Add(info)
             Next
             Return result
         End Function

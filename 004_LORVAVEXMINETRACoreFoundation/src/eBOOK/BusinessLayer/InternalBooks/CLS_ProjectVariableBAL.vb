@@ -7,14 +7,12 @@ Namespace eBook.BusinessLayer.InternalBooks
     ''' Project variables (table PROJECT_VARIABLES) on the configured system connection.
     ''' </summary>
     Public Class CLS_ProjectVariableBAL
-        Public Property ConnectionString As String = If(LORVAVEX.EVRERA.[GLOBAL].CONFIG Is Nothing, Nothing, LORVAVEX.EVRERA.[GLOBAL].CONFIG.SystemConnectionString)
-
         ''' <summary>
         ''' The variable stored for the program, section and name, or Nothing when none is stored.
         ''' </summary>
         Public Function GetProjectVariable(ProgramName As String, SectionName As String, VariableName As String) As CLS_ProjectVariableInfo
             Dim dt As DataTable = SqlHelper.ExecuteDatatable("SELECT TOP(1) * FROM PROJECT_VARIABLES WHERE ProgramName = @ProgramName AND SectionName = @SectionName AND VariableName = @VariableName",
-                                                             ConnectionString, New SqlParameter("@ProgramName", ProgramName), New SqlParameter("@SectionName", SectionName), New SqlParameter("@VariableName", VariableName))
+                                                             LORVAVEX.EVRERA.[GLOBAL].CONFIG.SystemConnectionString, New SqlParameter("@ProgramName", ProgramName), New SqlParameter("@SectionName", SectionName), New SqlParameter("@VariableName", VariableName))
             If dt.Rows.Count = 0 Then Return Nothing
             Dim dr As DataRow = dt.Rows(0)
             Dim info As New CLS_ProjectVariableInfo()
