@@ -41,7 +41,7 @@ Namespace Estuder.BusinessLayer
         End Function
 
         ''' <summary>
-        ''' Stores a new record, sets its Id and returns it.
+        ''' Stores a new record and returns its Id.
         ''' </summary>
         Public Function Insert(ByVal Info As CLS_EstuderConfigurationInfo) As Integer
             Dim sql As String = "INSERT INTO CONFIG99 (Nombre, Direccion, Empresa, NombreImg, Imagen, SmtpServer, SmtpPort, SmtpLogin, SmtpPass, SmtpSSL, AdminEmail," &
