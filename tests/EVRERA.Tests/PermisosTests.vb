@@ -228,6 +228,10 @@ Public Class PermisosTests
     <Fact>
     Public Sub GetMenuOptionPermissions_GivesTheUsersRightOnTheOption()
         NewMenuDatabase()
+        Exec("INSERT INTO [ADMIN].[SISTEMA](NOMBRE_SISTEMA, CODIGO_SISTEMA) VALUES('Compras','8');" &
+             "INSERT INTO [ADMIN].[SISTEMA](NOMBRE_SISTEMA, CODIGO_SISTEMA) VALUES('Tareas','9');" &
+             "INSERT INTO STGSEGM.SISTEMA(CVE_SIST, NB_SIST) VALUES('8','COMPRAS');" &
+             "INSERT INTO STGSEGM.SISTEMA(CVE_SIST, NB_SIST) VALUES('9','TAREAS')")
         GiveUserOption("ana", "5", 1)
         GiveUserOption("luis", "5", 0)
 

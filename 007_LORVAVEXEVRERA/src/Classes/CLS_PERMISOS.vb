@@ -525,9 +525,9 @@ Namespace Classes
     End Function
 
     ''' <summary>
-    ''' The ON 1=1 join pairs the option with every system, giving one row per system. Among the
-    ''' CASE conditions, VALOR is 0 when the user has no non-zero row for this option in that
-    ''' system, or when the system is TAREAS. Otherwise it is the user's PERMISO.
+    ''' One row for the option in the system asked for (@SystemCode). Among the CASE conditions,
+    ''' VALOR is 0 when the user has no non-zero row for this option in that system, or when the
+    ''' system is TAREAS. Otherwise it is the user's PERMISO.
     ''' </summary>
     Public Shared Function GetMenuOptionPermissionsTable(ByVal UserLogin As String,
                                                          ByVal SystemCode As String,
@@ -567,7 +567,7 @@ Namespace Classes
             sql.AppendLine("")
             sql.AppendLine("  LEFT JOIN STGSEGM.SISTEMA_PERSONAL AS sp ON sp.ID_USR = NULL AND sp.ID_SIST = sist.ID_SIST" & Environment.NewLine &
                            "  LEFT JOIN STGSEGM.DATOS_LBR_USR AS clbr ON clbr.ID_INF = sp.ID_INF AND clbr.ID_USR = sp.ID_USR")
-            sql.AppendLine("  WHERE mop.CVE_MENU_OPC = @OptionKey AND mop.TIPO_MENU_OPC = 1")
+            sql.AppendLine("  WHERE mop.CVE_MENU_OPC = @OptionKey AND mop.TIPO_MENU_OPC = 1 AND sist.CVE_SIST = @SystemCode")
 
             GetMenuOptionPermissionsTable = SqlHelper.ExecuteDatatable(sql.ToString(), PassConnectionString)
         Catch ex As Exception
