@@ -42,17 +42,21 @@ Namespace eBook
             Dim books As New CLS_Book
             Dim created As Boolean
 
-            Dim id = books.VerifyBookStruct(New CLS_BookInfo With {.Name = "VENTAS", .Description = "Ventas"}, NewTemplate("Ventas", "CLIENTE CHAR E"), created)
+            Dim id = books.VerifyBookStruct(New CLS_BookInfo With {.Name = "VENTAS", .Description = "Ventas"}, NewTemplate("Ventas", "CLIENTE CHAR E", "PRODUCTO CHAR D"), created)
             Assert.True(created)
             Assert.True(id > 0)
 
+            ' The template's new fields become columns of the book's tables; the fields it had stay as they are.
             Dim again = books.VerifyBookStruct(New CLS_BookStructure("NewBook", New CLS_BookInfo With {.Name = "VENTAS", .Description = "Otra", .ModuleName = "Facturas"},
-                                                                     String.Empty, NewTemplate("Ventas", "CLIENTE CHAR E", "FECHA CHAR E")), created)
+                                                                     String.Empty, NewTemplate("Ventas", "CLIENTE CHAR E", "PRODUCTO CHAR D", "TELEFONO CHAR E", "CANTIDAD INT D")), created)
             Assert.False(created)
             Assert.Equal(id, again)
             Dim book = books.GetBook(id)
             Assert.Equal({"Facturas", "Ventas"}, {book.ModuleName, book.Description})
-            Assert.Equal(2, CInt(SqlHelper.ExecuteScalar("SELECT COUNT(*) FROM TEMPLATE_FIELDS WHERE TemplateId = @Id", cs, New SqlParameter("@Id", book.TemplateId))))
+            Assert.Equal(4, CInt(SqlHelper.ExecuteScalar("SELECT COUNT(*) FROM TEMPLATE_FIELDS WHERE TemplateId = @Id", cs, New SqlParameter("@Id", book.TemplateId))))
+            Assert.Equal({"Id", "NUM_DOC", "RENGLON", "PRODUCTO", "CANTIDAD"}, Columns("SELECT * FROM DET_" & id, cs))
+            SqlHelper.ExecuteNonQuery(String.Format("INSERT INTO ENC_{0} (CLIENTE, TELEFONO) VALUES ('Ana', '555')", id), cs)
+            Assert.Equal(1, books.GetNumDocFromFilter(id, "TELEFONO = '555'"))
         End Sub
 
         <Fact>

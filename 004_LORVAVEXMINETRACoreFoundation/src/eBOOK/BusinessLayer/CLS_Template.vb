@@ -13,7 +13,8 @@ Namespace eBOOK.BusinessLayer
         ''' <summary>
         ''' Finds the template by Name, creating it when missing, and adds the fields it lacks (matched by FieldName,
         ''' ignoring case); with UpdateFields the fields it has take these fields' Description, FieldType, SectionType and
-        ''' Length. TemplateCreated tells whether the template or any field was created. Returns the template's Id.
+        ''' Length. A field added to a template that already existed becomes a column of the tables of the books built on it
+        ''' (CLS_MAESTRA.AddTemplateColumn). TemplateCreated tells whether the template or any field was created. Returns the template's Id.
         ''' </summary>
         Public Function VerifyTemplateStruct(ConnectionString As String, ByRef TemplateCreated As Boolean, Optional UpdateFields As Boolean = False) As Integer
             Try
@@ -38,6 +39,9 @@ Namespace eBOOK.BusinessLayer
                     If row Is Nothing Then
                         SqlHelper.ExecuteNonQuery("INSERT INTO TEMPLATE_FIELDS (TemplateId, FieldName, Description, FieldType, SectionType, Length) " &
                                                   "VALUES (@TemplateId, @FieldName, @Description, @FieldType, @SectionType, @Length)", ConnectionString, values)
+                        If result IsNot Nothing AndAlso Not IsDBNull(result) Then
+                            Call New DataLayer.CLS_MAESTRA With {.ConnectionString = ConnectionString}.AddTemplateColumn(templateId, field.FieldName)
+                        End If
                         TemplateCreated = True
                     ElseIf UpdateFields Then
                         SqlHelper.ExecuteNonQuery("UPDATE TEMPLATE_FIELDS SET Description = @Description, FieldType = @FieldType, SectionType = @SectionType, " &
