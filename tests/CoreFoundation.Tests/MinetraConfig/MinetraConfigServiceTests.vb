@@ -8,8 +8,9 @@ Public Class MinetraConfigServiceTests
 
     <Fact>
     Public Sub GetEmailIsRefusedWithoutAValidLicense()
-        ' Mono's WCF client leaves a completed TransactionScope on the thread that calls it, which would break the
-        ' database tests that follow on this thread; so the calls run on a thread of their own.
+        ' On Mono, opening and closing the in-process stand-in's ServiceHost leaves a completed TransactionScope on that
+        ' thread, which would break the database tests that follow on this thread; so the host and the calls run on a
+        ' thread of their own.
         Dim failure As Exception = Nothing
         Dim caller As New Thread(Sub()
                                      Dim client As New ServiceClient()
