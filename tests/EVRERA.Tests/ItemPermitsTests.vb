@@ -19,6 +19,11 @@ Public Class ItemPermitsTests
         Assert.Equal({"OPT M01", "RPT R07"}, items.Select(Function(i) i.Type & " " & i.Code).OrderBy(Function(s) s).ToArray())
         Assert.True(items.All(Function(i) i.Permit))
         Assert.Empty(CLS_ITEM_PERMITS.GetMenuOptionGroupPermissions("OTHERS"))
+
+        ' Saving again replaces the group's rows: an unchecked item is no longer permitted.
+        permits.Items(1).Permit = False
+        permits.SavePermissions("ADMINS")
+        Assert.Equal({"OPT M01"}, CLS_ITEM_PERMITS.GetMenuOptionGroupPermissions("ADMINS").Select(Function(i) i.Type & " " & i.Code).ToArray())
     End Sub
 
     <Fact>

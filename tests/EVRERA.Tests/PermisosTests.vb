@@ -191,14 +191,20 @@ Public Class PermisosTests
     End Sub
 
     <Fact>
-    Public Sub GetMenuOptionGroupPermissions_ReadsTheGroupsFlagsBySystemCode()
+    Public Sub GetMenuOptionGroupPermissions_ReadsWhatSaveMenuOptionPermissionSavedForTheSystem()
         NewMenuDatabase()
-        Exec("INSERT INTO GRUPO_PERMISOS(CON_CODE, CVE_SIST, PERMISO) VALUES('G1','7',4); INSERT INTO GRUPO_PERMISOS(CON_CODE, CVE_SIST, PERMISO) VALUES('G1','8',6)")
+        Exec("INSERT INTO [ADMIN].[SISTEMA](NOMBRE_SISTEMA, CODIGO_SISTEMA) VALUES('Compras','CMP')")
+        Dim saved As CLS_PERMISOS = SetFlags(4)
+        saved.Sistema = "2"
+        saved.SaveMenuOptionPermission("12", "G1")
+        saved = SetFlags(6)
+        saved.Sistema = "1"
+        saved.SaveMenuOptionPermission("13", "G1")
 
-        Dim p As CLS_PERMISOS = CLS_PERMISOS.GetMenuOptionGroupPermissions("G1", "7")
+        Dim p As CLS_PERMISOS = CLS_PERMISOS.GetMenuOptionGroupPermissions("G1", "CMP")
 
         Assert.Equal("4", Flags(p))
-        Assert.Equal("1", p.Sistema)
+        Assert.Equal("2", p.Sistema)
         Assert.Equal("", Flags(CLS_PERMISOS.GetMenuOptionGroupPermissions("G1", "99")))
     End Sub
 
@@ -217,6 +223,9 @@ Public Class PermisosTests
         NewMenuDatabase()
         GiveUserOption("ana", "3", 1)
         GiveUserOption("ana", "5", 1)
+        ' A menu_tareasN right of another system is not taken.
+        Exec("INSERT INTO STGSEGM.MENU_OPCIONES(CVE_MENU_OPC, CVE_SIST, NB_MENU_OPC_KEY, TIPO_MENU_OPC) VALUES('4','8','menu_tareasN',1);" &
+             "INSERT INTO STGSEGM.MENU_OPCIONES_PERM_USR(NB_USR_LOGIN, ID_USR_WIN, CVE_SIST, CVE_MENU_OPC, PERMISO) VALUES('ana','ana','8','4',1)")
 
         Dim t As DataTable = CLS_PERMISOS.GetPermissionsTable("7")
 
@@ -231,24 +240,28 @@ Public Class PermisosTests
         Exec("INSERT INTO [ADMIN].[SISTEMA](NOMBRE_SISTEMA, CODIGO_SISTEMA) VALUES('Compras','8');" &
              "INSERT INTO [ADMIN].[SISTEMA](NOMBRE_SISTEMA, CODIGO_SISTEMA) VALUES('Tareas','9');" &
              "INSERT INTO STGSEGM.SISTEMA(CVE_SIST, NB_SIST) VALUES('8','COMPRAS');" &
-             "INSERT INTO STGSEGM.SISTEMA(CVE_SIST, NB_SIST) VALUES('9','TAREAS')")
-        GiveUserOption("ana", "5", 1)
-        GiveUserOption("luis", "5", 0)
+             "INSERT INTO STGSEGM.SISTEMA(CVE_SIST, NB_SIST) VALUES('9','TAREAS');" &
+             "INSERT INTO STGSEGM.MENU_OPCIONES(CVE_MENU_OPC, CVE_SIST, NB_MENU_OPC_KEY, TIPO_MENU_OPC) VALUES('menu_ventas_d','7','menu_ventas_d',1);" &
+             "INSERT INTO STGSEGM.MENU_OPCIONES_PERM_USR(NB_USR_LOGIN, CVE_SIST, CVE_MENU_OPC, PERMISO) VALUES('ana','9','menu_ventas_d',6)")
+        GiveUserOption("ana", "menu_ventas_d", 4)
+        GiveUserOption("luis", "menu_ventas_d", 0)
 
-        Dim t As DataTable = CLS_PERMISOS.GetMenuOptionPermissionsTable("7", "5")
+        ' The user's right on the option (PERMISO) is the flag; rights in TAREAS read 0.
+        Dim t As DataTable = CLS_PERMISOS.GetMenuOptionPermissionsTable("7", "menu_ventas_d")
 
-        Assert.Equal("1,5,1", String.Join(",", t.Rows.Cast(Of DataRow)().Single().ItemArray))
-        Assert.Equal("5", Flags(CLS_PERMISOS.GetMenuOptionPermissions("7", "5")))
-        Assert.Equal("", Flags(CLS_PERMISOS.GetMenuOptionPermissions("luis", "7", "5")))
+        Assert.Equal("1,4,4", String.Join(",", t.Rows.Cast(Of DataRow)().Single().ItemArray))
+        Assert.Equal("4", Flags(CLS_PERMISOS.GetMenuOptionPermissions("7", "menu_ventas_d")))
+        Assert.Equal("", Flags(CLS_PERMISOS.GetMenuOptionPermissions("luis", "7", "menu_ventas_d")))
+        Assert.Equal("", Flags(CLS_PERMISOS.GetMenuOptionPermissions("9", "menu_ventas_d")))
     End Sub
 
     <Fact>
     Public Sub GetGlobalPermissions_TakesTheOptionsRightsOnlyWhenTheUserHasThem()
         NewMenuDatabase()
         GiveUserOption("ana", "3", 1)
-        GiveUserOption("ana", "5", 1)
+        GiveUserOption("ana", "5", 4)
 
-        Assert.Equal("5", Flags(CLS_PERMISOS.GetGlobalPermissions("7", "5")))
+        Assert.Equal("4", Flags(CLS_PERMISOS.GetGlobalPermissions("7", "5")))
         Assert.Equal("3", Flags(CLS_PERMISOS.GetGlobalPermissions("7", "6")))
         Assert.Equal("3", Flags(CLS_PERMISOS.GetGlobalPermissions("7")))
     End Sub

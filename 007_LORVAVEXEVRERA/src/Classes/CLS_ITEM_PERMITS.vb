@@ -51,9 +51,9 @@ Public Class CLS_ITEM_PERMITS
         Return Me.SavePermissions(GroupCode, [GLOBAL].CONFIG.PassConnectionString)
     End Function
     ''' <summary>
-    ''' Sends one batch: a comment line naming the group, then a single multi-row INSERT of items
-    ''' with Permit set and a non-blank type and code. If none qualify, only the comment is sent. A
-    ''' blank group code runs nothing and returns 0.
+    ''' Sends one batch: a comment line naming the group, a DELETE of the group's rows, then a single
+    ''' multi-row INSERT of items with Permit set and a non-blank type and code. If none qualify, the
+    ''' group is left with no rows. A blank group code runs nothing and returns 0.
     ''' </summary>
     Public Function SavePermissions(GroupCode As String, PassConnectionString As String) As Integer
         Try
@@ -63,6 +63,7 @@ Public Class CLS_ITEM_PERMITS
                 ' CR and LF become spaces so the group code stays on the "--" comment line and
                 ' cannot spill into the statement after it.
                 sbQuery.AppendLine(String.Format("-- Save permissions for group: [{0}] --", GroupCode.Trim().Replace(vbCr, " ").Replace(vbLf, " ")))
+                sbQuery.AppendLine("DELETE FROM ITEM_PERMITS WHERE [GROUP] = @GROUP")
 
                 If Me.Items IsNot Nothing Then
                     If Me.Items.Count > 0 Then
@@ -85,7 +86,7 @@ Public Class CLS_ITEM_PERMITS
                     End If
                 End If
 
-                Return SqlHelper.ExecuteNonQuery(sbQuery.ToString(), PassConnectionString)
+                Return SqlHelper.ExecuteNonQuery(sbQuery.ToString(), PassConnectionString, New SqlParameter("@GROUP", GroupCode.Trim()))
             End If
         Catch ex As Exception
             ' Only the message survives; the original exception type and stack trace are dropped.

@@ -216,15 +216,15 @@ Namespace Classes
                     "DELETE FROM STGSEGM.MENU_OPCIONES_PERM_USR" & Environment.NewLine &
                     " FROM STGSEGM.MENU_OPCIONES_PERM_USR dl" & Environment.NewLine &
                     " WHERE CON_CODE = '{0}'" & Environment.NewLine &
-                    " AND CVE_SIST={1}" & Environment.NewLine &
+                    " AND CVE_SIST='{1}'" & Environment.NewLine &
                     " AND NOT EXISTS(" & Environment.NewLine &
                     " SELECT ID_USR" & Environment.NewLine &
                     " FROM STGSEGM.USUARIO_SISTEMA US" & Environment.NewLine &
                     " INNER JOIN STGSEGM.SISTEMA SIST ON SIST.ID_SIST = US.ID_SIST" & Environment.NewLine &
                     " WHERE US.ID_USR = dl.ID_USR" & Environment.NewLine &
-                    " AND SIST.CVE_SIST = {1});",
+                    " AND SIST.CVE_SIST = '{1}');",
                     SqlText(GroupCode),
-                    systemCode,
+                    SqlText(systemCode),
                     Environment.NewLine)
                 sql.AppendFormat(
                     "DECLARE @OptionKey VARCHAR(64) = '{0}';{2}",
@@ -240,13 +240,13 @@ Namespace Classes
                         If Not String.IsNullOrWhiteSpace(permission.ToString()) Then
                             permission.AppendFormat("    UNION ALL{0}", Environment.NewLine)
                         End If
-                        ' The system code goes in without quotes inside CAST(... AS INT), so it
-                        ' must be a numeric literal. With flags 2 and 5 set this yields two SELECT
-                        ' rows joined by one UNION ALL, one row per flag.
+                        ' The system code goes in as quoted text, like the group code. With flags 2
+                        ' and 5 set this yields two SELECT rows joined by one UNION ALL, one row per
+                        ' flag.
                         permission.AppendFormat(
-                        "SELECT CAST('{0}' AS NVARCHAR(64)) AS CON_CODE, CAST({1} AS INT) AS CVE_SIST, @OptionKey AS CVE_MENU_OPC, CAST({2} AS INT) AS PERMISO",
+                        "SELECT CAST('{0}' AS NVARCHAR(64)) AS CON_CODE, CAST('{1}' AS NVARCHAR(20)) AS CVE_SIST, @OptionKey AS CVE_MENU_OPC, CAST({2} AS INT) AS PERMISO",
                         SqlText(GroupCode),
-                        systemCode,
+                        SqlText(systemCode),
                         i.ToString())
                     End If
                 Next
@@ -450,8 +450,9 @@ Namespace Classes
 
     ''' <summary>
     ''' VALOR is forced to 0 when the user's row for the option belongs to the system named TAREAS,
-    ''' and it is 0 when the user has no row. Otherwise it is the stored PERMISO. Systems named
-    ''' TAREAS are also left out by the WHERE.
+    ''' and it is 0 when the user has no row. Otherwise it is the stored PERMISO. Only options of
+    ''' SystemCode come back, systems named TAREAS are also left out by the WHERE, and a last row
+    ''' 0,0,0 follows.
     ''' </summary>
     Public Shared Function GetPermissionsTable(ByVal UserLogin As String,
                                                ByVal SystemCode As String,
@@ -467,9 +468,9 @@ Namespace Classes
         sql.AppendFormat("LEFT JOIN STGSEGM.MENU_OPCIONES_PERM_USR AS PERM_USR ON PERM_USR.CVE_MENU_OPC = MENU.CVE_MENU_OPC AND PERM_USR.CVE_SIST = MENU.CVE_SIST AND PERM_USR.ID_USR_WIN='{0}'{1}" &
                          "LEFT JOIN STGSEGM.MENU_OPCIONES_PERM_USR AS TareasPermT ON TareasPermT.CVE_MENU_OPC = MENU.CVE_MENU_OPC AND TareasPermT.NB_USR_LOGIN='{0}'{1}", SqlText(UserLogin), Environment.NewLine)
         sql.AppendLine("WHERE MENU.NB_MENU_OPC_KEY = 'menu_tareasN' AND MENU.TIPO_MENU_OPC = 1" & Environment.NewLine &
-                       "AND MENU.CVE_SIST NOT IN (SELECT SistModT.CVE_SIST FROM tSysModT as SistModT)" & Environment.NewLine &
-                       "UNION SELECT 0,0,0")
-        sql.AppendFormat("SELECT 1 FROM STGSEGM.SISTEMA WHERE NB_SIST='{0}'{1}", SqlText(SystemCode), Environment.NewLine)
+                       "AND MENU.CVE_SIST NOT IN (SELECT SistModT.CVE_SIST FROM tSysModT as SistModT)")
+        sql.AppendFormat("AND MENU.CVE_SIST = '{0}'{1}", SqlText(SystemCode), Environment.NewLine)
+        sql.AppendLine("UNION SELECT 0,0,0")
         sql.AppendLine("")
         sql.AppendLine("")
         sql.AppendLine("")
@@ -525,9 +526,10 @@ Namespace Classes
     End Function
 
     ''' <summary>
-    ''' One row for the option in the system asked for (@SystemCode). Among the CASE conditions,
-    ''' VALOR is 0 when the user has no non-zero row for this option in that system, or when the
-    ''' system is TAREAS. Otherwise it is the user's PERMISO.
+    ''' The rows carry the rights (PERMISO, given as ID_PERM) that the user holds on the option in the
+    ''' system asked for (@SystemCode), or one row with ID_PERM 0 when there is none. Among the CASE
+    ''' conditions, VALOR is 0 when the user has no non-zero row for this option in that system, or
+    ''' when the system is TAREAS. Otherwise it is the user's PERMISO.
     ''' </summary>
     Public Shared Function GetMenuOptionPermissionsTable(ByVal UserLogin As String,
                                                          ByVal SystemCode As String,
@@ -544,8 +546,8 @@ Namespace Classes
             sql.AppendLine("  SELECT CVE_SIST FROM STGSEGM.SISTEMA WHERE NB_SIST = 'TAREAS'")
             sql.AppendLine(")")
             sql.AppendLine("SELECT CAST(sist.ID_SIST AS INT) AS ID_SIST" & Environment.NewLine &
-                           "  ,CAST(mop.CVE_MENU_OPC AS BIGINT) AS ID_PERM" & Environment.NewLine &
-                           "  ,CASE WHEN dl.CVE_MENU_OPC IS NULL OR ui.CVE_SIST IS NOT NULL OR sist.ID_SIST IN (SELECT SistModT.CVE_SIST FROM tSysModT as SistModT) THEN 0" & Environment.NewLine &
+                           "  ,CAST(ISNULL(mp.PERMISO, 0) AS BIGINT) AS ID_PERM" & Environment.NewLine &
+                           "  ,CASE WHEN dl.CVE_MENU_OPC IS NULL OR ui.CVE_SIST IS NOT NULL OR sist.CVE_SIST IN (SELECT SistModT.CVE_SIST FROM tSysModT as SistModT) THEN 0" & Environment.NewLine &
                            "  ELSE mp.PERMISO END AS VALOR")
             sql.AppendLine("  FROM STGSEGM.MENU_OPCIONES mop" & Environment.NewLine &
                            "  LEFT JOIN (SELECT ID_SIST, CVE_SIST FROM STGSEGM.SISTEMA) sist ON 1=1")
@@ -581,9 +583,9 @@ Namespace Classes
     End Function
 
     ''' <summary>
-    ''' Reads by group code and system code as text, not by id. Each PERMISO row sets its flag to
-    ''' True. An unknown system gives an empty instance, and errors are rethrown with the message
-    ''' wrapped.
+    ''' Reads the rows that SaveMenuOptionPermission writes, for every option, by group code and
+    ''' system code as text, not by id. Each PERMISO row sets its flag to True. An unknown system
+    ''' gives an empty instance, and errors are rethrown with the message wrapped.
     ''' </summary>
     Public Shared Function GetMenuOptionGroupPermissions(ByVal GroupCode As String,
                                                          ByVal SystemCode As String,
@@ -594,7 +596,7 @@ Namespace Classes
             If GetMenuOptionGroupPermissions._IDSIST > 0 Then
                 GetMenuOptionGroupPermissions._SISTEMA = GetMenuOptionGroupPermissions._IDSIST
                 Dim sql As New StringBuilder()
-                sql.AppendFormat("SELECT * FROM GRUPO_PERMISOS WHERE CON_CODE = '{0}' AND CVE_SIST='{1}'", SqlText(GroupCode), SqlText(SystemCode))
+                sql.AppendFormat("SELECT * FROM STGSEGM.MENU_OPCIONES_PERMISO WHERE CON_CODE = '{0}' AND CVE_SIST='{1}'", SqlText(GroupCode), SqlText(SystemCode))
                 Dim t As DataTable = SqlHelper.ExecuteDatatable(sql.ToString(), PassConnectionString)
 
                 If t IsNot Nothing Then
