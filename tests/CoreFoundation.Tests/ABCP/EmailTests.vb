@@ -33,10 +33,12 @@ Public Class EmailTests
     <Fact>
     Public Sub NotifiesAFlagOnlyToAUserWhoTakesMailAtAValidAddress()
         Dim config As New CLS_EstuderConfigurationInfo With {.SmtpServer = "127.0.0.1", .SmtpPort = smtp.Port, .SmtpLogin = "avisos@example.com", .SmtpPass = "x"}
+        Dim results As New List(Of Boolean)
         For Each destinationId As Integer In {AddUser("ana@example.com", True), AddUser("luis@example.com", False), AddUser("no-es-correo", True)}
-            messages.SendNotificationEmail(New CLS_MessageInfo With {.DestinationId = destinationId, .Asunto = "Junta", .Message = "Revisar el plan",
-                                                                     .InitialDate = #1/2/2026 10:00:00 AM#, .FinalDate = #1/2/2026 11:00:00 AM#}, config)
+            results.Add(messages.SendNotificationEmail(New CLS_MessageInfo With {.DestinationId = destinationId, .Asunto = "Junta", .Message = "Revisar el plan",
+                                                                                 .InitialDate = #1/2/2026 10:00:00 AM#, .FinalDate = #1/2/2026 11:00:00 AM#}, config))
         Next
+        Assert.Equal({True, False, False}, results)
         Dim mail As String = Sent().Single()
         Assert.Contains("From: avisos@example.com", mail)
         Assert.Contains("To: ana@example.com", mail)
@@ -47,8 +49,8 @@ Public Class EmailTests
     Public Sub SendsByMailToAListWithAttachments()
         Dim attachment As String = Path.Combine(folder, "plan.txt")
         File.WriteAllText(attachment, "plan")
-        messages.SendByMail("127.0.0.1", smtp.Port.ToString(), "", "", "jefe@example.com", "Jefe", New List(Of String) From {"a@example.com", "b@example.com"},
-                            "Informe", "<b>Listo</b>", True, True, New List(Of String) From {attachment}, False)
+        Assert.True(messages.SendByMail("127.0.0.1", smtp.Port.ToString(), "", "", "jefe@example.com", "Jefe", New List(Of String) From {"a@example.com", "b@example.com"},
+                                        "Informe", "<b>Listo</b>", True, True, New List(Of String) From {attachment}, False))
         Dim mail As String = Sent().Single()
         Assert.Contains("To: a@example.com, b@example.com", mail)
         Assert.Contains("Subject: Informe", mail)

@@ -78,14 +78,14 @@ Public Class BitacoraTests
     Public Sub WhileUpgrading_NothingIsWritten()
         Dim cs As String = StandInDatabase.NewDatabase()
         Dim user As Classes.CLS_USUARIO = NewUser(cs)
-        File.WriteAllText("C:upgr.pcm", "")
+        File.WriteAllText("C:\upgr.pcm", "")
         Try
             Dim log As New CLS_Bitacora()
             Assert.Equal(0, log.PushBitacora(1, CLS_BitacoraInfo.eType.Login, "entrada", "PC-1"))
             Assert.Equal(0, log.PushBitacora(1, CLS_BitacoraInfo.eType.Login, "entrada"))
             Assert.Equal(0, log.PushBitacora(user, CLS_BitacoraInfo.eType.Login, "entrada"))
         Finally
-            File.Delete("C:upgr.pcm")
+            File.Delete("C:\upgr.pcm")
         End Try
         Assert.Equal(0, CInt(SqlHelper.ExecuteScalar("SELECT COUNT(*) FROM BITACORA", cs)))
         Assert.Equal(0, CInt(SqlHelper.ExecuteScalar("SELECT COUNT(*) FROM BITACORA_ESTADISTICAS", cs)))

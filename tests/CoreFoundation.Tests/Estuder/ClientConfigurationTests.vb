@@ -64,13 +64,11 @@ Public Class ClientConfigurationTests
         Assert.False(config.InstallBackgroundImage(New Byte() {9}, "otra.png"))
         Assert.Equal(source, config.GetPublishedImageName(config.GetConfig()))
 
-        ' Cleared: the default background is written as a JPEG under "<< none >>"; then bytes install under a Windows path,
-        ' which is published in the current folder from the stored bytes.
+        ' Cleared: installing first publishes the default background, a JPEG written to DefaultBackground.jpg; the bytes
+        ' install under a Windows path, which is published in the current folder from the stored bytes.
         config.ClearImage()
-        Dim defaultImage As String = config.GetPublishedImageName(config.GetConfig())
-        Assert.Equal(Path.Combine(folder, "<< none >>"), defaultImage)
-        Assert.Equal(New Byte() {&HFF, &HD8}, File.ReadAllBytes(defaultImage).Take(2).ToArray())
         Assert.True(config.InstallBackgroundImage(New Byte() {4, 5, 6}, "D:\img\logo fondo.jpg"))
+        Assert.Equal(New Byte() {&HFF, &HD8}, File.ReadAllBytes(Path.Combine(folder, "DefaultBackground.jpg")).Take(2).ToArray())
         Dim published As String = config.GetPublishedImageName(config.GetConfig())
         Assert.Equal(Path.Combine(folder, "logo fondo.jpg"), published)
         Assert.Equal(New Byte() {4, 5, 6}, File.ReadAllBytes(published))

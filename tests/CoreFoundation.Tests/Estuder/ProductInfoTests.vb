@@ -1,3 +1,4 @@
+Imports System.IO
 Imports LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer
 Imports Xunit
 
@@ -16,8 +17,16 @@ Public Class ProductInfoTests
         Assert.Equal(1, product.Save(stored))
         Assert.Equal("5.3.0.0", product.GetEntityObject().EstuderVersion)
 
-        Assert.Equal(id, product.Save())
-        Assert.Equal("Estuder.exe", product.GetEntityObject().EstuderVersion)
+        ' Without argument the version is the file version of Estuder.exe in the program's folder; with no such file -1 comes back.
+        Assert.Equal(-1, product.Save())
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, CLS_ProductInfo.EstuderExeFile)
+        File.Copy(GetType(CLS_ProductInfo).Assembly.Location, exe, True)
+        Try
+            Assert.Equal(id, product.Save())
+            Assert.Equal("1.0.0.0", product.GetEntityObject().EstuderVersion)
+        Finally
+            File.Delete(exe)
+        End Try
         Assert.Throws(Of Exception)(Function() product.Save(Nothing))
     End Sub
 End Class

@@ -45,6 +45,8 @@ Namespace eBook
             Dim id = books.VerifyBookStruct(New CLS_BookInfo With {.Name = "VENTAS", .Description = "Ventas"}, NewTemplate("Ventas", "CLIENTE CHAR E", "PRODUCTO CHAR D"), created)
             Assert.True(created)
             Assert.True(id > 0)
+            ' The session moves to another database; the book is still updated in this instance's own.
+            StandInDatabase.NewDatabase()
 
             ' The template's new fields become columns of the book's tables; the fields it had stay as they are.
             Dim again = books.VerifyBookStruct(New CLS_BookStructure("NewBook", New CLS_BookInfo With {.Name = "VENTAS", .Description = "Otra", .ModuleName = "Facturas"},

@@ -97,8 +97,8 @@ Public Class CLS_Message
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function SendNotificationEmail(FlagInfo As CLS_MessageInfo, EstuderConfigurationInfo As Estuder.EntityObjects.CLS_EstuderConfigurationInfo) As Boolean
-        ' Nothing is sent when DestinationId is not positive, the user is not found, the address
-        ' fails validation or UseMail is off.
+        ' Nothing is sent, and False comes back, when DestinationId is not positive, the user is
+        ' not found, the address fails validation or UseMail is off.
         If FlagInfo Is Nothing Then Throw New ArgumentNullException("FlagInfo")
         If EstuderConfigurationInfo Is Nothing Then Throw New Exception("SMTP Configuration is Invalid")
         If FlagInfo.DestinationId > 0 Then
@@ -110,6 +110,7 @@ Public Class CLS_Message
                     If EVRERA.BusinessLayer.CLS_Email.IsValidEmailAddress(.Email) AndAlso .UseMail Then
                         ' The SMTP login is also used as the sender address.
                         EVRERA.BusinessLayer.CLS_Email.SendNotificationEmail(EstuderConfigurationInfo.SmtpServer, EstuderConfigurationInfo.SmtpPort, EstuderConfigurationInfo.SmtpLogin, EstuderConfigurationInfo.SmtpPass, EstuderConfigurationInfo.SmtpSSL, EstuderConfigurationInfo.SmtpLogin, .Email, FlagInfo.ScheduleCode, FlagInfo.Asunto, FlagInfo.Message, FlagInfo.InitialDate, FlagInfo.FinalDate, FlagInfo.Ubicacion)
+                        Return True
                     End If
                 End If
             End With
@@ -214,6 +215,7 @@ Public Class CLS_Message
     Public Function SendByMail(SmtpServer As String, SmtpPort As String, SmtpLogin As String, SmtpPass As String, StrFrom As String, DisplayNameFrom As String, StrTo As List(Of String), StrSubject As String, StrMessage As String, HighPriority As Boolean, UseHTML As Boolean, AttachFileList As List(Of String), EnableSSL As Boolean) As Boolean
         Try
             CLS_Email.SendEmailMessage(SmtpServer, SmtpPort, SmtpLogin, SmtpPass, StrFrom, DisplayNameFrom, StrTo, StrSubject, StrMessage, HighPriority, UseHTML, AttachFileList, EnableSSL)
+            Return True
         Catch ex2 As Exception
             Throw New Exception(ex2.Message)
         End Try

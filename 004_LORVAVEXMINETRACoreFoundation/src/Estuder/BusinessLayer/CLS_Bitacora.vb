@@ -80,7 +80,7 @@ Public Class CLS_Bitacora
     ''' Only the existence of the marker file is checked. Its contents are never read.
     ''' </summary>
     Private Function IsUpgrading() As Object
-        Return System.IO.File.Exists("C:upgr.pcm")
+        Return System.IO.File.Exists("C:\upgr.pcm")
     End Function
 End Class
 End Namespace

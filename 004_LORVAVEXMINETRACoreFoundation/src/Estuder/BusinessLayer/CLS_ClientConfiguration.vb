@@ -43,7 +43,7 @@ Public Class CLS_ClientConfiguration
                     configFile.Image = imageData
                     ' GetPublishedImageName and InstallBackgroundImage compare against this name.
                     configFile.ImageName = "<< none >>"
-                    config99.Update(configFile)
+                    Return config99.Update(configFile)
                 End If
             End If
         Catch ex As Exception
@@ -81,8 +81,8 @@ Public Class CLS_ClientConfiguration
                     Else
                         Return ConfigInfo.ImageName
                     End If
-                ElseIf Not File.Exists("<< none >>") Then
-                    Dim pImagePath = Path.Combine(System.Environment.CurrentDirectory, "<< none >>")
+                ElseIf Not File.Exists("DefaultBackground.jpg") Then
+                    Dim pImagePath = Path.Combine(System.Environment.CurrentDirectory, "DefaultBackground.jpg")
                     Dim imageData = CLS_Image.ConvertImageToByteArray(My.Resources.DefaultBackground, System.Drawing.Imaging.ImageFormat.Jpeg)
 
                     CLS_FileAccess.WriteFile(pImagePath, imageData)
@@ -108,10 +108,10 @@ Public Class CLS_ClientConfiguration
             If File.Exists(ImageFullPath) Then
                 Dim configFile As CLS_EstuderConfigurationInfo = config99.GetConfig(String.Empty)
                 If configFile IsNot Nothing AndAlso configFile.Id > 0 Then
-                    ' Installs only when the published name contains "<< none >>", so an existing
-                    ' image is never replaced. Call ClearImage first. The check itself may write
-                    ' image files to disk.
-                    If InStr(GetPublishedImageName(configFile), "<< none >>", CompareMethod.Binary) > 0 Then
+                    ' Installs only when no image is set, that is when the stored or the published
+                    ' name is "<< none >>", so an existing image is never replaced. Call ClearImage
+                    ' first. The check itself may write image files to disk.
+                    If InStr(GetPublishedImageName(configFile), "<< none >>", CompareMethod.Binary) > 0 OrElse String.Compare(configFile.ImageName, "<< none >>", True) = 0 Then
                         configFile.Image = CLS_FileAccess.GetFileAsByteArray(ImageFullPath)
                         configFile.ImageName = ImageFullPath
                         Save(configFile)
@@ -136,7 +136,7 @@ Public Class CLS_ClientConfiguration
         Try
             Dim configFile As CLS_EstuderConfigurationInfo = config99.GetConfig(String.Empty)
             If Not configFile Is Nothing AndAlso configFile.Id > 0 Then
-                If InStr(GetPublishedImageName(configFile), "<< none >>", CompareMethod.Binary) > 0 Then
+                If InStr(GetPublishedImageName(configFile), "<< none >>", CompareMethod.Binary) > 0 OrElse String.Compare(configFile.ImageName, "<< none >>", True) = 0 Then
                     configFile.Image = ImageBytes
                     configFile.ImageName = ImagePath
                     Save(configFile)
@@ -162,7 +162,7 @@ Public Class CLS_ClientConfiguration
                     Dim imageData As Byte() = New Byte() {}
                     configFile.LogoFileData = imageData
                     configFile.LogoFileName = "<< none >>"
-                    config99.Update(configFile)
+                    Return config99.Update(configFile)
                 End If
             End If
         Catch ex As Exception

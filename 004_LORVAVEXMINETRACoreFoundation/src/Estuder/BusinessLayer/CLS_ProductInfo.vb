@@ -52,14 +52,14 @@ Namespace Estuder.BusinessLayer
         End Function
 
         ''' <summary>
-        ''' Loads the stored record, sets its version and saves it. Returns the loaded record's Id,
-        ''' not the result of Save. Any failure returns -1, including when the record or its save
-        ''' fails.
+        ''' Loads the stored record, sets its version to the file version of Estuder.exe in the
+        ''' program's folder and saves it. Returns the loaded record's Id, not the result of Save. Any
+        ''' failure returns -1, including a missing Estuder.exe or a failed load or save.
         ''' </summary>
         Public Function Save() As Integer
             Try
                 Const VersionCode As String = "Estuder.exe"
-                Dim Version As String = VersionCode
+                Dim Version As String = FileVersionInfo.GetVersionInfo(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, VersionCode)).FileVersion
                 Dim ProductInfo As EntityObjects.CLS_ProductInfo = _DAL.GetEntityObject()
                 If Not String.IsNullOrEmpty(Version) Then
                     ProductInfo.EstuderVersion = Version

@@ -389,10 +389,8 @@ Public Class CLS_Book
                     '------------------------------------------------------------------------------------------
                     'se actualiza el libro en su acceso de autorización
                     Try
-                        ' A fresh CLS_Book takes its connection from EVRERA.GLOBAL.CONFIG, not
-                        ' from this instance's ConnectionString, so this save goes through that
-                        ' connection.
-                        Dim o As New CLS_Book
+                        ' The book is saved back to this instance's database, where it was read.
+                        Dim o As New CLS_Book With {.ConnectionString = _ConnStr}
 
                         o.Save(oBook)
                     Catch ex As Exception
