@@ -15,7 +15,7 @@ Module Example
         [GLOBAL].CONFIG = New CLS_Config99 With {.PassConnectionString = cs, .SystemConnectionString = cs}
         [GLOBAL].gUsuario = New CLS_USUARIO With {.Login = "ana"}
 
-        Dim script As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "007_LORVAVEXEVRERA", "src", "Database", "LORVAVEX.sql")
+        Dim script As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "LORVAVEX.EVRERA", "Database", "LORVAVEX.sql")
         SqlHelper.ExecuteNonQuery(File.ReadAllText(script), cs)
         SqlHelper.ExecuteNonQuery("INSERT INTO [ADMIN].[SISTEMA] (NOMBRE_SISTEMA, CODIGO_SISTEMA) VALUES ('Ventas', 'VT')", cs)
 

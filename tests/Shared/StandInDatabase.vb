@@ -33,7 +33,7 @@ Public Module StandInDatabase
                                                             End Sub
         End If
         Dim cs As String = server.ConnectionString("db" & Guid.NewGuid().ToString("N"))
-        SqlHelper.ExecuteNonQuery(File.ReadAllText(Path.Combine(RepositoryRoot, "007_LORVAVEXEVRERA", "src", "Database", "LORVAVEX.sql")), cs)
+        SqlHelper.ExecuteNonQuery(File.ReadAllText(Path.Combine(RepositoryRoot, "src", "LORVAVEX.EVRERA", "Database", "LORVAVEX.sql")), cs)
         [GLOBAL].CONFIG = New BusinessLayer.CLS_Config99 With {.PassConnectionString = cs, .SystemConnectionString = cs}
         Return cs
     End Function
