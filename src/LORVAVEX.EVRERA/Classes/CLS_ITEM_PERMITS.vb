@@ -201,9 +201,7 @@ Public Class CLS_ITEM_PERMITS
             sbQuery.AppendLine("SELECT [IG].[ITEM_TYPE], [IG].[ITEM_CODE], [IG].[GROUP], [IG].[DSCRPTN] AS [GROUP_DESCRIPTION], [IG].[GROUP_CONFIG] AS [ITEM_GROUP_CONFIG] FROM [ITEMS_GROUPS] AS [IG]")
             sbQuery.AppendLine("WHERE [IG].[ITEM_TYPE] = @ITMTYPE AND [IG].[ITEM_CODE] = @OPTNITM")
 
-            Dim dtConfigs As DataTable = SqlHelper.ExecuteDatatable(sbQuery.ToString(), PassConnectionString)
-
-            Return dtConfigs
+            Return SqlHelper.ExecuteDatatable(sbQuery.ToString(), PassConnectionString)
         Catch ex As Exception
             Throw New Exception(String.Format("Error getting menu option permissions table: {0}", ex.Message))
         End Try

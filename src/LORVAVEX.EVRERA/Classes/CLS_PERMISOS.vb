@@ -280,8 +280,7 @@ Namespace Classes
     Public Shared Function GetPermitById_(ByVal PermitId As Integer, nIDSIST As Integer) As DataTable
 
         Try
-            Dim t As DataTable = SqlHelper.ExecuteDatatable("SELECT * FROM TIPOS_PERMISO WHERE ID_SIST = " & nIDSIST.ToString & " AND CVE_PERM = " & PermitId, CONFIG.CONN_STRING_PASS)
-            Return t
+            Return SqlHelper.ExecuteDatatable("SELECT * FROM TIPOS_PERMISO WHERE ID_SIST = " & nIDSIST.ToString & " AND CVE_PERM = " & PermitId, CONFIG.CONN_STRING_PASS)
 
         Catch ex As Exception
             MessageBox.Show("No se puede leer la informacion de permisos del usuario. " & ex.Message)
@@ -478,9 +477,7 @@ Namespace Classes
         sql.AppendLine("")
         sql.AppendLine("")
         sql.AppendLine("")
-        Dim resultTable As DataTable = SqlHelper.ExecuteDatatable(sql.ToString(), PassConnectionString)
-
-        GetPermissionsTable = resultTable
+        GetPermissionsTable = SqlHelper.ExecuteDatatable(sql.ToString(), PassConnectionString)
 
     End Function
 
