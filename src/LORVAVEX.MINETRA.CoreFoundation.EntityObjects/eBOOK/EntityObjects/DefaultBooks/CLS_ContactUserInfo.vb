@@ -6,7 +6,7 @@ Public Class CLS_ContactUserInfo
 
 #Region "Objetos Internos"
     ''' <summary>
-    ''' Id maps to lowercase num_doc, unlike NUM_DOC in the other entity classes. All other column
+    ''' Id maps to lowercase num_doc, unlike NUM_DOC in the other default books. All other column
     ''' names equal their property names.
     ''' </summary>
     Public Class FieldName

@@ -202,8 +202,8 @@ Public Class CLS_SemaphoreConfigInfo
     ''' </summary>
     Public Class FieldName
         ''' <summary>
-        ''' Unlike the other constants, this column name differs from the property name. It is upper
-        ''' case here and lower case in CLS_SubConjuntosIntegradorInfo.FieldName.
+        ''' Like Code, Name and Description, this column name differs from its property name. It is
+        ''' upper case here and lower case in CLS_SubConjuntosIntegradorInfo.FieldName.
         ''' </summary>
         Public Const Id As String = "NUM_DOC"
         Public Const Code As String = "Codigo"
