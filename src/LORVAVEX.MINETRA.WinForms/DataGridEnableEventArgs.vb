@@ -1,9 +1,9 @@
 Public Class DataGridEnableEventArgs
     Inherits EventArgs
 
-    Public Overloads Property Column As Integer
-    Public Overloads Property Row As Integer
-    Public Overloads Property EnableValue As Boolean
+    Public Property Column As Integer
+    Public Property Row As Integer
+    Public Property EnableValue As Boolean
 
     ''' <summary>
     ''' Arguments are row then column, opposite to the property declaration order.
