@@ -216,8 +216,8 @@ Public Class CLS_Message
         Try
             CLS_Email.SendEmailMessage(SmtpServer, SmtpPort, SmtpLogin, SmtpPass, StrFrom, DisplayNameFrom, StrTo, StrSubject, StrMessage, HighPriority, UseHTML, AttachFileList, EnableSSL)
             Return True
-        Catch ex2 As Exception
-            Throw New Exception(ex2.Message)
+        Catch ex As Exception
+            Throw New Exception(ex.Message)
         End Try
 
     End Function

@@ -44,11 +44,9 @@ Public Class CLS_Permission
         Try
             If Not PermissionInfo Is Nothing Then
                 If PermissionInfo.Id = 0 Then
-                    Dim Id As Integer = _CLS_Permission.Insert(PermissionInfo)
-                    Return Id
+                    Return _CLS_Permission.Insert(PermissionInfo)
                 Else
-                    Dim Id As Integer = _CLS_Permission.Update(PermissionInfo)
-                    Return Id
+                    Return _CLS_Permission.Update(PermissionInfo)
                 End If
             Else
                 Throw New Exception("El Objeto Destino no es válido")
