@@ -9,14 +9,14 @@ Namespace Estuder.BusinessLayer
 ''' and the writes then return 0.
 ''' </summary>
 Public Class CLS_Bitacora
-    Private hr As New DataLayer.CLS_Bitacora
+    Private _DAL As New DataLayer.CLS_Bitacora
     Private bitacoraEstadisticas As New CLS_BitacoraEstadisticas_BAL
     Public Property ConnectionString As String
         Get
-            Return hr.ConnectionString
+            Return _DAL.ConnectionString
         End Get
         Set(value As String)
-            hr.ConnectionString = value
+            _DAL.ConnectionString = value
         End Set
     End Property
     <Obsolete("Función obsoleta")> Public Function PushBitacora(ByVal UserId As Integer, ByVal LogType As CLS_BitacoraInfo.eType, ByVal LogMessage As String, ByVal StationName As String) As Integer
@@ -24,14 +24,14 @@ Public Class CLS_Bitacora
         If IsUpgrading() Then
             Return 0
         End If
-        Return hr.PushBitacora(UserId, LogType, LogMessage, StationName)
+        Return _DAL.PushBitacora(UserId, LogType, LogMessage, StationName)
     End Function
     <Obsolete("Función obsoleta")> Public Function PushBitacora(ByVal UserId As Integer, ByVal LogType As CLS_BitacoraInfo.eType, ByVal LogMessage As String) As Integer
         If IsUpgrading() Then
             Return 0
         End If
         ' The station name falls back to this machine's name from SystemInformation.ComputerName.
-        Return hr.PushBitacora(UserId, LogType, LogMessage, System.Windows.Forms.SystemInformation.ComputerName)
+        Return _DAL.PushBitacora(UserId, LogType, LogMessage, System.Windows.Forms.SystemInformation.ComputerName)
     End Function
     Public Function PushBitacora(ByVal User As EVRERA.Classes.CLS_USUARIO, ByVal LogType As CLS_BitacoraInfo.eType, ByVal LogMessage As String, ByVal formName As String, ByVal element As CLS_OptionTypeInfo.eMinetraElement) As Integer
         If IsUpgrading() Then
@@ -39,11 +39,11 @@ Public Class CLS_Bitacora
         End If
         ' The audit log is written first, and its result is what gets returned. If the statistics
         ' write below throws, this audit row is already stored.
-        Dim x As Integer = hr.PushBitacora(User, LogType, LogMessage, System.Windows.Forms.SystemInformation.ComputerName, EVRERA.GLOBAL.SateliteProductName, formName, element, "Strix")
+        Dim LogId As Integer = _DAL.PushBitacora(User, LogType, LogMessage, System.Windows.Forms.SystemInformation.ComputerName, EVRERA.GLOBAL.SateliteProductName, formName, element, "Strix")
         ' A ProjectCode that is not numeric becomes 0, so "A12" gives 0 and "42" gives 42. A
         ' numeric value with a fraction is rounded by CInt.
         bitacoraEstadisticas.PushBitacora(User, LogType, LogMessage, formName, element, CInt(If(IsNumeric(CONFIG.ProjectCode), CONFIG.ProjectCode, 0)))
-        Return x
+        Return LogId
     End Function
     Public Function PushBitacora(ByVal User As EVRERA.Classes.CLS_USUARIO, ByVal LogType As CLS_BitacoraInfo.eType, ByVal LogMessage As String, ByVal element As CLS_OptionTypeInfo.eMinetraElement) As Integer
         ' Logs with no form name.
@@ -57,29 +57,29 @@ Public Class CLS_Bitacora
         Return PushBitacora(User, LogType, LogMessage, String.Empty, 0)
     End Function
     Public Function GetSimpleReport(ByVal InitialDate As Date, ByVal FinalDate As Date) As DataTable
-        Return hr.GetSimpleReport(InitialDate, FinalDate)
+        Return _DAL.GetSimpleReport(InitialDate, FinalDate)
     End Function
     Public Function GetSimpleReport(ByVal InitialDate As Date, ByVal FinalDate As Date, ByVal UserId As String) As DataTable
-        Return hr.GetSimpleReport(InitialDate, FinalDate, UserId)
+        Return _DAL.GetSimpleReport(InitialDate, FinalDate, UserId)
     End Function
     Public Function ExisteEnBitacora(ByVal InitialDate As Date, ByVal FinalDate As Date, _
                                        ByVal TipoBitacora As CLS_BitacoraInfo.eType) As Boolean
-        Return hr.ExisteEnBitacora(InitialDate, FinalDate, TipoBitacora)
+        Return _DAL.ExisteEnBitacora(InitialDate, FinalDate, TipoBitacora)
     End Function
     Public Function GetBitacora(ByVal InitialDate As Date, ByVal FinalDate As Date, _
                                        ByVal TipoBitacora As CLS_BitacoraInfo.eType, ByVal Mensaje As String) As System.Collections.Generic.List(Of CLS_BitacoraInfo)
-        Return hr.GetBitacora(InitialDate, FinalDate, TipoBitacora, Mensaje)
+        Return _DAL.GetBitacora(InitialDate, FinalDate, TipoBitacora, Mensaje)
     End Function
     Public Function SpaceUsed(ByVal Dias As Integer) As Single
-        Return hr.SpaceUsed(Dias)
+        Return _DAL.SpaceUsed(Dias)
     End Function
     Public Function CleanBitacora(ByVal Dias As Integer) As Boolean
-        Return hr.CleanBitacora(Dias)
+        Return _DAL.CleanBitacora(Dias)
     End Function
     ''' <summary>
     ''' Only the existence of the marker file is checked. Its contents are never read.
     ''' </summary>
-    Private Function IsUpgrading() As Object
+    Private Function IsUpgrading() As Boolean
         Return System.IO.File.Exists("C:\upgr.pcm")
     End Function
 End Class
