@@ -39,8 +39,7 @@ Public Class CLS_ClientConfiguration
             If configFile IsNot Nothing Then
                 If configFile.Id > 0 Then
                     ' The data is set to an empty array, not Nothing.
-                    Dim imageData As Byte() = New Byte() {}
-                    configFile.Image = imageData
+                    configFile.Image = New Byte() {}
                     ' GetPublishedImageName and InstallBackgroundImage compare against this name.
                     configFile.ImageName = "<< none >>"
                     Return config99.Update(configFile)
@@ -159,8 +158,7 @@ Public Class CLS_ClientConfiguration
             Dim configFile As CLS_EstuderConfigurationInfo = config99.GetConfig(String.Empty)
             If configFile IsNot Nothing Then
                 If configFile.Id > 0 Then
-                    Dim imageData As Byte() = New Byte() {}
-                    configFile.LogoFileData = imageData
+                    configFile.LogoFileData = New Byte() {}
                     configFile.LogoFileName = "<< none >>"
                     Return config99.Update(configFile)
                 End If

@@ -58,8 +58,7 @@ Namespace Estuder.BusinessLayer
         ''' </summary>
         Public Function Save() As Integer
             Try
-                Const VersionCode As String = "Estuder.exe"
-                Dim Version As String = FileVersionInfo.GetVersionInfo(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, VersionCode)).FileVersion
+                Dim Version As String = FileVersionInfo.GetVersionInfo(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, EstuderExeFile)).FileVersion
                 Dim ProductInfo As EntityObjects.CLS_ProductInfo = _DAL.GetEntityObject()
                 If Not String.IsNullOrEmpty(Version) Then
                     ProductInfo.EstuderVersion = Version

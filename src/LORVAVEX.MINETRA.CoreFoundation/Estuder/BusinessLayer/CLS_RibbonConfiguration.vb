@@ -48,9 +48,8 @@ Namespace Estuder.BusinessLayer
                     Dim PageId = InsertParent(New CLS_RibbonConfigurationInfo With {.Descripcion = PageName, .ItemType = 0, .ParentId = 0, .ProgramCode = ProgramCode})
 
                     ' The single group created here takes the page's name.
-                    Dim Id = InsertParent(New CLS_RibbonConfigurationInfo With {.Descripcion = PageName, .ItemType = 1, .ParentId = PageId, .ProgramCode = ProgramCode})
+                    Dim GroupId = InsertParent(New CLS_RibbonConfigurationInfo With {.Descripcion = PageName, .ItemType = 1, .ParentId = PageId, .ProgramCode = ProgramCode})
 
-                    Dim GroupId = Id
                     Dim optionId As Integer
 
                     ' The menu table is loaded once and reused for every name in the loop.
@@ -93,7 +92,7 @@ Namespace Estuder.BusinessLayer
                 .ItemType = 0
                 .ProgramCode = ProgramCode
 
-                .Id = CInt(_objData.RibbonGetElementId(.ProgramCode, .ItemType, .Descripcion, .ParentId))
+                .Id = _objData.RibbonGetElementId(.ProgramCode, .ItemType, .Descripcion, .ParentId)
                 If .Id <= 0 Then
                     .Id = InsertParent(RibbonConfigurationInfo)
                 End If
@@ -110,7 +109,7 @@ Namespace Estuder.BusinessLayer
                 .ItemType = 1
                 .ProgramCode = ProgramCode
 
-                .Id = CInt(_objData.RibbonGetElementId(.ProgramCode, .ItemType, .Descripcion, .ParentId))
+                .Id = _objData.RibbonGetElementId(.ProgramCode, .ItemType, .Descripcion, .ParentId)
             End With
 
             ' A new group is inserted. An existing group keeps its row and has only its order
@@ -118,7 +117,7 @@ Namespace Estuder.BusinessLayer
             If RibbonConfigurationInfo.Id <= 0 Then
                 RibbonConfigurationInfo.Id = InsertParent(RibbonConfigurationInfo)
             Else
-                Dim Neworder = CInt(_objData.RibbonGetFieldValue(RibbonConfigurationInfo.Id, "Order"))
+                Dim Neworder = CInt(_objData.RibbonGetFieldValue(RibbonConfigurationInfo.Id, CLS_RibbonConfigurationInfo.FieldName.Order))
                 If RibbonConfigurationInfo.Order <> Neworder Then
                     _objData.RibbonUpdateOrder(RibbonConfigurationInfo.Id, RibbonConfigurationInfo.Order)
                 End If
@@ -142,14 +141,14 @@ Namespace Estuder.BusinessLayer
                     .ParentId = GroupId
                     .ProgramCode = ProgramCode
 
-                    .Id = CInt(_objData.RibbonGetElementId(.ProgramCode, .ItemType, .Descripcion, .ParentId))
+                    .Id = _objData.RibbonGetElementId(.ProgramCode, .ItemType, .Descripcion, .ParentId)
                 End With
                 ' Existing items are matched on program code, type, name and group. Only their
                 ' order is updated; their MenuOptionId is not rewritten.
                 If RibbonConfigurationInfo.Id <= 0 Then
                     RibbonConfigurationInfo.Id = InsertChild(RibbonConfigurationInfo)
                 Else
-                    Dim NewOrder = CInt(_objData.RibbonGetFieldValue(RibbonConfigurationInfo.Id, "Order"))
+                    Dim NewOrder = CInt(_objData.RibbonGetFieldValue(RibbonConfigurationInfo.Id, CLS_RibbonConfigurationInfo.FieldName.Order))
                     If RibbonConfigurationInfo.Order <> NewOrder Then
                         _objData.RibbonUpdateOrder(RibbonConfigurationInfo.Id, RibbonConfigurationInfo.Order)
                     End If
@@ -182,7 +181,7 @@ Namespace Estuder.BusinessLayer
                 .Order = 9999
                 .ProgramCode = ProgramCode
 
-                .Id = CInt(_objData.RibbonGetElementId(.ProgramCode, .ItemType, .Descripcion, .ParentId))
+                .Id = _objData.RibbonGetElementId(.ProgramCode, .ItemType, .Descripcion, .ParentId)
             End With
 
             If RibbonConfigurationInfo.Id > 0 Then
@@ -202,7 +201,7 @@ Namespace Estuder.BusinessLayer
         Public Function RibbonGetElementId(ByVal RibbonConfigurationInfo As CLS_RibbonConfigurationInfo) As Integer
             Try
                 With RibbonConfigurationInfo
-                    Return CInt(_objData.RibbonGetElementId(.ProgramCode, .ItemType, .Descripcion, .ParentId))
+                    Return _objData.RibbonGetElementId(.ProgramCode, .ItemType, .Descripcion, .ParentId)
                 End With
             Catch ex As Exception
                 Throw New Exception(String.Format("There was an error performing the operation:{0}", ex.Message))

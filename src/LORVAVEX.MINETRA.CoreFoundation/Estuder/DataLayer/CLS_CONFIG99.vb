@@ -71,14 +71,14 @@ Namespace Estuder.BusinessLayer
         ''' The background image bytes of the system's record.
         ''' </summary>
         Public Function GetImageData() As Byte()
-            Return Bytes("Imagen")
+            Return Bytes(Field.ImageBytes)
         End Function
 
         ''' <summary>
         ''' The logo bytes of the system's record.
         ''' </summary>
         Public Function GetLogoFileData() As Byte()
-            Return Bytes("LogoFileData")
+            Return Bytes(Field.LogoFileData)
         End Function
 
         ''' <summary>
