@@ -442,13 +442,13 @@ Public Class CLS_Book
                 ' again when the tables are created.
                 BookStruct.Book.TemplateId = intTemplateId
                 'Una vez creado el template, hay que guardar el libro
-                Dim strBookId As String = CStr(Save(BookStruct.Book))
+                Dim intBookId As Integer = Save(BookStruct.Book)
                 'Crear las tablas para el libro (ENC_ND, DET_ND)
                 CreateNormalBookTables(BookStruct.Book)
                 'Verificar si se cuenta con SimpleHelps por defecto, esta función difiere para cada libro, por eso la sobrecarga debe ser 
                 'implementada en los libros que lo necesiten
                 VerifyDefaultBookHelps(BookStruct.Book.Name)
-                Return CInt(strBookId)
+                Return intBookId
             Else
                 Throw New Exception("LORVAVEX.MINETRA.CoreFoundation.eBOOK.BusinessLayer.CLS_Book.CreateBook(): La información a utilizar no contiene datos.")
             End If
@@ -521,12 +521,12 @@ Public Class CLS_Book
             'Si se pasó libro
             If BookInfo IsNot Nothing AndAlso BookInfo.projectId <> 0 Then
                 'cargamos el proyecto interno
-                Dim tmpClsPresentationLayer As New Chk_Net.BusinessLayer.CLS_Project
+                Dim ProjectBAL As New Chk_Net.BusinessLayer.CLS_Project
 
                 Dim Project As CHK_NET.EntityObjects.CLS_ProjectInfo = Corp.BusinessLayer.CLS_Projects_BAL.GetProject(BookInfo.projectId)
 
                 'get connection string
-                Dim conexion As Object = tmpClsPresentationLayer.GetConnectionStringsObject(Project)
+                Dim conexion As Object = ProjectBAL.GetConnectionStringsObject(Project)
                 ' This is set before the book lookup, so the caller gets the project's connection
                 ' string even if the lookup that follows throws. The connection object is late
                 ' bound, so it only needs a ConnectionString member.
@@ -560,13 +560,13 @@ Public Class CLS_Book
             'Si se pasó libro
             If BookInfo IsNot Nothing AndAlso BookInfo.projectId <> 0 Then
                 'cargamos el proyecto interno
-                Dim tmpClsPresentationLayer As New Chk_Net.BusinessLayer.CLS_Project
+                Dim ProjectBAL As New Chk_Net.BusinessLayer.CLS_Project
 
                 ' This is the same as the two-argument overload, except that the project record is
                 ' read through the given corporate connection string.
                 Dim Project As CHK_NET.EntityObjects.CLS_ProjectInfo = Corp.BusinessLayer.CLS_Projects_BAL.GetProject(BookInfo.projectId, MinetraCorpConection)
                 'de ahí sacas conexión
-                Dim conexion As Object = tmpClsPresentationLayer.GetConnectionStringsObject(Project)
+                Dim conexion As Object = ProjectBAL.GetConnectionStringsObject(Project)
                 OriginalConnectionString = conexion.ConnectionString
 
                 'Ahora consultamos el eBook.CLS_BOOK con el nombre del libro sin el pref

@@ -192,9 +192,9 @@ Public Class CLS_FIELDNOTES
             If Note IsNot Nothing Then
 
                 oField = New CLS_FIELDNOTES
-                Dim oArray As CLS_NOTAS_CAMPO = New CLS_NOTAS_CAMPO
+                Dim oFiltro As CLS_NOTAS_CAMPO = New CLS_NOTAS_CAMPO
 
-                With oArray
+                With oFiltro
 
                     If Note.BookId <> oField.BookId Then
                         .Cve_Bloq = Note.BookId
@@ -226,7 +226,7 @@ Public Class CLS_FIELDNOTES
                         .Tipo_Sec = Note.SectionType
                     End If
 
-                    lst_nt = CLS_NOTAS_CAMPO.findBy(oArray)
+                    lst_nt = CLS_NOTAS_CAMPO.findBy(oFiltro)
 
                     If lst_nt IsNot Nothing Then
 
