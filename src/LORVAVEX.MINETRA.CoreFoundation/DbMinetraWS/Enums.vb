@@ -1,4 +1,4 @@
-' The enums DbMinetraWS/Reference.vb uses and lacks; serialized by member name (members as in the 002 entities'
+' The enums DbMinetraWS/Reference.vb uses and lacks; serialized by member name (members as in the entity objects'
 ' CHK_NET CLS_LicenseInfo.eStatus, CLS_LicenseInfo.eType and ABCP CLS_RelGroupUserInfo.eStatus).
 Namespace DbMinetraWS
     <System.SerializableAttribute(),

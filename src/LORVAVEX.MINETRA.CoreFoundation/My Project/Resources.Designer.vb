@@ -1,6 +1,6 @@
 Namespace My.Resources
     ''' <summary>
-    ''' The part's images, embedded as plain resources (DefaultBackground.png: a blank placeholder background).
+    ''' This library's images, embedded as plain resources (DefaultBackground.png: a blank placeholder background).
     ''' </summary>
     <Global.Microsoft.VisualBasic.HideModuleName()>
     Friend Module Resources
