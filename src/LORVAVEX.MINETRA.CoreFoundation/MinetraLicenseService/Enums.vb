@@ -1,4 +1,4 @@
-' The enums MinetraLicenseService.Designer.vb uses and lacks; serialized by member name (members as in the 002 entities'
+' The enums MinetraLicenseService.Designer.vb uses and lacks; serialized by member name (members as in the entity objects'
 ' CLS_LicenseInfo.eStatus, CLS_LicenseInfo.eType and CLS_ClientInfo.eClientType).
 Namespace MinetraLicenseService
     <System.SerializableAttribute(),
